@@ -1,0 +1,49 @@
+''' <summary>
+''' Each entry is a control placed on a tab page and also held in this list, so adding and removing
+''' keep the page and the list in step.
+''' </summary>
+Public Class aosSkillAttrItemArray
+    ' Declare a collection to hold the structures
+    Inherits CollectionBase
+
+    ' Define a method to add structures to the collection
+    Public Function AddNewNUD(ByVal tp As TabPage, ByRef nm As String, ByVal id As Integer) As aosSkillAttrItem
+        Dim leCloser As New aosSkillAttrItem
+
+        List.Add(leCloser)
+        tp.Controls.Add(leCloser)
+        leCloser.ControlTabPage = tp
+        leCloser.Top = 4
+        leCloser.Left = 4
+        leCloser.Width = 648
+        leCloser.Height = 30
+        ' This is set after List.Add, so Tag equals the item's index in the list. Remove only
+        ' takes the last item, so the remaining tags stay correct.
+        leCloser.Tag = Me.Count - 1
+
+        leCloser.ItemName = nm
+        leCloser.ItemID = id
+
+        Return leCloser
+    End Function
+
+    ' Define a method to delete structures from the collection
+    Public Sub Remove()
+        ' Does nothing when the list is empty. Otherwise the control leaves its tab page before it
+        ' leaves the list.
+        If Count > 0 Then
+            With Item(Count - 1)
+                .ControlTabPage.Controls.Remove(Item(Me.Count - 1))
+            End With
+            List.RemoveAt(Count - 1)
+        End If
+    End Sub
+
+    ' Return a reference to an item in the list using the Item property
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As aosSkillAttrItem
+        Get
+            Return CType(List(Index), aosSkillAttrItem)
+        End Get
+    End Property
+
+End Class
