@@ -17,10 +17,10 @@ Public Class RDBInterface
         Dim dFile As FileInfo
 
         prvStrAOPath = strAOPath
-        ' The list index is the data file number ReadDataFile computes, so the order files are
-        ' added decides which file an offset lands in. The pattern's dot matches any character,
-        ' anywhere in the full name.
-        For Each dFile In strCDRomLoc.GetFiles("ResourceDatabase.*")
+        ' The list index is the data file number ReadDataFile computes, so the files are added
+        ' in name order (.dat, .dat.001, ...), whatever order the directory lists them in. The
+        ' pattern's dot matches any character, anywhere in the full name.
+        For Each dFile In strCDRomLoc.GetFiles("ResourceDatabase.*").OrderBy(Function(f) f.Name, StringComparer.Ordinal)
             If PrimaryDatafileExp.IsMatch(dFile.FullName) Then
                 prvDataFiles.Add(New binFile(dFile.FullName))
             End If

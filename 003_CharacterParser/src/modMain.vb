@@ -344,6 +344,19 @@ Partial Module modMain
         objFrmMain.ShowDialog()
     End Sub
 
+    ' processFile runs on a worker thread, so these hand their work to frmMain's UI thread.
+    Public Sub updateStatus(ByVal msg As String)
+        objFrmMain.Invoke(New frmMain.updateUITextDelegateType(AddressOf objFrmMain.updateStatusD), msg)
+    End Sub
+
+    Public Sub showMsgBox(ByVal msg As String)
+        objFrmMain.Invoke(New frmMain.updateUITextDelegateType(AddressOf objFrmMain.showMsgBoxD), msg)
+    End Sub
+
+    Public Sub enableButton()
+        objFrmMain.Invoke(New frmMain.updateUIVoidDelegateType(AddressOf objFrmMain.enableButtonD))
+    End Sub
+
     Public Function readInt32(ByVal rdr As BinaryReader) As Int32
         Dim b() As Byte
         Dim n As Integer
