@@ -290,13 +290,14 @@ Partial Public Class ihControl1
     Private Sub processFilter(ByVal res As String, ByVal current_symbiant As String)
         Dim i As Integer
 
-        ' res is a "#"-separated list
-        Dim SAndS() As String = res.Split("#")
+        ' res is a "#"-separated list; an empty result adds no blank entry
+        Dim SAndS() As String = res.Split(New Char() {"#"c}, StringSplitOptions.RemoveEmptyEntries)
 
         cmbSymbSpirit.Items.Clear()
 
-        ' allowing original symbiant to be reloaded if it has a name
-        If current_symbiant <> "                   ...                   " Then
+        ' The placeholder heads every list, so an empty slot stays selected after a filter and a
+        ' named symbiant can still be removed.
+        If Not res.StartsWith("                   ...                   ") Then
             cmbSymbSpirit.Items.Add("                   ...                   ")
         End If
 
@@ -304,7 +305,8 @@ Partial Public Class ihControl1
             cmbSymbSpirit.Items.Add(SAndS(i))
         Next
 
-        ' reset combobox to existing symbiant (if avail'd again)
+        ' reset combobox to existing symbiant (if avail'd again), else to the placeholder
+        cmbSymbSpirit.SelectedIndex = 0
         For i = 0 To cmbSymbSpirit.Items.Count - 1
             If cmbSymbSpirit.Items.Item(i) = current_symbiant Then
                 cmbSymbSpirit.SelectedIndex = i

@@ -263,6 +263,9 @@ Module modXML
               Case Else
                 eCode = xmlR.Name
             End Select
+            ' An empty item, such as <S_ITEM /> for a slot with no symbiant, raises no EndElement,
+            ' so it ends its slot here.
+            If xmlR.IsEmptyElement And xmlR.Name.EndsWith("_ITEM") Then amx += 1
           Case XmlNodeType.Text
             Select Case eCode
               Case "PROF"
@@ -286,8 +289,8 @@ Module modXML
           Case XmlNodeType.EndElement
             Select Case xmlR.Name
               Case "I_ITEM"
-                ' Only the end tag moves to the next slot, so child values land in the item being
-                ' read; more than 13 items overflow and fail the load.
+                ' The end tag, or an empty item above, moves to the next slot, so child values land
+                ' in the item being read; more than 13 items overflow and fail the load.
                 amx += 1
               Case "S_ITEM"
                 amx += 1

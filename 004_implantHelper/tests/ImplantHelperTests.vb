@@ -1,0 +1,152 @@
+Imports System.Xml
+
+' One main window for the whole class, as the program has: the slot panels live in module lists.
+Public Class ImplantHelperFixture
+    Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "ih_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Home)
+        Using c As New Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Home, "ihData.db"))
+            c.Open()
+            Using cmd = c.CreateCommand()
+                cmd.CommandText = File.ReadAllText("ihData.sql")
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        File.Copy("ih_windows.ini", Path.Combine(Home, "ih_windows.ini"))
+        ChDir(Home)
+        objFrmMain = New frmMain
+        objFrmMain.Show()
+    End Sub
+End Class
+
+Public Class ImplantHelperTests
+    Implements IClassFixture(Of ImplantHelperFixture)
+
+    Private Const Empty As String = SEL_STRING
+    Private ReadOnly home As String
+
+    Public Sub New(fixture As ImplantHelperFixture)
+        home = fixture.Home
+        doReset()
+        objFrmMain.cmbProfession.SelectedIndex = 1
+    End Sub
+
+    Private Shared Function Benefits() As String()
+        Return objFrmMain.lstBenefits.Items.Cast(Of String)().ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Build_AddsClusterBonusesAcrossSlotsAndListsRequirements()
+        impA(1).QL = 200
+        impA(1).setElement("Shiny", "Intelligence")
+        impA(1).setElement("Bright", "Treatment")
+        impA(10).QL = 200
+        impA(10).setElement("Bright", "Intelligence")
+
+        doBuild()
+
+        ' Shiny 63 + bright 47 at QL 200 for the same ability.
+        Assert.Contains("Intelligence : 110", Benefits())
+        Assert.Contains("Treatment : 36", Benefits())
+        Dim head = objFrmMain.lvReqs.Items(1)
+        Assert.Equal("Head", head.Text)
+        Assert.Equal("1000", head.SubItems(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndOpen_KeepsSlotsAfterAnEmptySymbiantSlot()
+        impA(0).setElement("", Empty)
+        impA(1).QL = 150
+        impA(1).setElement("Shiny", "Sense")
+        impA(12).setElement("", "Feet Symbiant, Artillery Unit Alpha (QL150)")
+        shopA(12).ShoppingStatus = "YNY"
+        Dim f = Path.Combine(home, "layout.ih")
+        saveXML(f)
+        Assert.Contains("<S_ITEM />", File.ReadAllText(f))
+
+        doReset()
+        loadXML(f)
+
+        Assert.Equal("S", impA(0).SorI)
+        Assert.Equal(150, impA(1).QL)
+        Assert.Equal("Sense", impA(1).ShinyCluster)
+        Assert.Equal("Feet Symbiant, Artillery Unit Alpha (QL150)", impA(12).SymbiantOrSpirit)
+        Assert.Equal("YNY", shopA(12).ShoppingStatus)
+    End Sub
+
+    <Fact>
+    Public Sub Open_ReadsTheLayoutCharacterParserWrites()
+        Dim items = String.Concat(Enumerable.Repeat("    <I_ITEM>" & vbCrLf & "        <QL>1</QL>" & vbCrLf & "    </I_ITEM>" & vbCrLf, 11))
+        Dim f = Path.Combine(home, "implant_layout_x.ih")
+        File.WriteAllText(f, "<?xml version=""1.0"" encoding=""utf-8"" standalone=""yes""?>" & vbCrLf & "<IMPLANTS>" & vbCrLf & "    <PROF>4</PROF>" & vbCrLf &
+            "    <I_ITEM>" & vbCrLf & "        <QL>200</QL>" & vbCrLf & "        <FADED>Nano Pool</FADED>" & vbCrLf & "        <SHINY>Strength</SHINY>" & vbCrLf & "    </I_ITEM>" & vbCrLf &
+            "    <S_ITEM>" & vbCrLf & "        <NAME>Head Symbiant, Artillery Unit Alpha (QL150)</NAME>" & vbCrLf & "    </S_ITEM>" & vbCrLf & items &
+            "    <SHOPPING>" & vbCrLf & String.Concat(Enumerable.Repeat("        <STATUS>NNN</STATUS>" & vbCrLf, 13)) & "    </SHOPPING>" & vbCrLf & "</IMPLANTS>" & vbCrLf)
+
+        loadXML(f)
+
+        Assert.Equal(4, objFrmMain.cmbProfession.SelectedIndex)
+        Assert.Equal("Strength", impA(0).ShinyCluster)
+        Assert.Equal("Nano Pool", impA(0).FadedCluster)
+        Assert.Equal("Head Symbiant, Artillery Unit Alpha (QL150)", impA(1).SymbiantOrSpirit)
+    End Sub
+
+    <Fact>
+    Public Sub ImportMatrix_SetsClustersAndSymbiants()
+        Dim f = Path.Combine(home, "layout.mtx")
+        File.WriteAllText(f, "<Matrix><ProfessionID>2</ProfessionID>" &
+            "<ClusterList><ClusterID>7</ClusterID><Implant>Eye</Implant><QL>120</QL><SlotType>Bright</SlotType></ClusterList>" &
+            "<SymbiantList><ID>3</ID><QL>150</QL><LocationID>2</LocationID></SymbiantList></Matrix>")
+
+        loadIMatrixXML(f)
+
+        Assert.Equal(2, objFrmMain.cmbProfession.SelectedIndex)
+        Assert.Equal(120, impA(0).QL)
+        Assert.Equal("Pistol", impA(0).BrightCluster)
+        Assert.Equal("Head Symbiant, Artillery Unit Alpha (QL150)", impA(1).SymbiantOrSpirit)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsAOSkills_WritesTheBuiltBonuses()
+        impA(0).QL = 300
+        impA(0).setElement("EOE", "")
+        impA(1).QL = 200
+        impA(1).setElement("Bright", "Max Health")
+        doBuild()
+        Dim f = Path.Combine(home, "layout.imps")
+
+        saveAOSkillsXML(f)
+
+        Dim doc As New XmlDocument
+        doc.Load(f)
+        Assert.Equal("80", doc.SelectSingleNode("/IMP/SKILL[@NAME='Pistol']/IMP").InnerText)
+        Assert.Equal("360", doc.SelectSingleNode("/IMP/HP/IMP").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub Suggest_ListsClustersThatKeepThePreferredAbility()
+        impA(1).setElement("Shiny", "Intelligence")
+        objFrmMain.tcMain.SelectedTab = objFrmMain.tpSuggest
+        objFrmMain.chkSuggestSta.Checked = True
+        objFrmMain.chkSuggestPsy.Checked = True
+        objFrmMain.cmdSuggest.PerformClick()
+
+        Dim rows = objFrmMain.lvSuggest.Items.Cast(Of Windows.Forms.ListViewItem)().Where(Function(r) r.Text = "Head").ToList()
+        Assert.NotEmpty(rows)
+        Assert.All(rows, Sub(r) Assert.Contains(r.SubItems(3).Text, {"Stamina", "Psychic"}))
+        Assert.DoesNotContain(rows, Function(r) r.SubItems(1).Text = "Shiny")
+    End Sub
+
+    <Fact>
+    Public Sub Find_ThenSetAndBuild_KeepsEmptySymbiantSlots()
+        impA(1).setElement("", Empty)
+        objFrmMain.cmbFind.SelectedItem = "Pistol"
+
+        Assert.Equal(Empty, impA(1).SymbiantOrSpirit)
+        objFrmMain.tcMain.SelectedTab = objFrmMain.tpImplants
+        objFrmMain.cmdSet.PerformClick()
+        doBuild()
+        Assert.Equal("Pistol", impA(0).BrightCluster)
+    End Sub
+End Class
