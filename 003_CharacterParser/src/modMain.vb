@@ -1465,10 +1465,10 @@ Partial Module modMain
         Dim rfound As Integer
 
         lfound = base_str.IndexOf(start_str)
-        ' The end marker is searched from the start marker's position, not after it.
-        ' "equipment_map_X.html" with "map_" and ".html" returns "X". With no end marker, the
-        ' result stops before the last character.
-        rfound = base_str.IndexOf(end_str, lfound)
+        ' The end marker is searched from the start marker's position, not after it, or from the
+        ' beginning when there is no start marker. "equipment_map_X.html" with "map_" and ".html"
+        ' returns "X". With no end marker, the result stops before the last character.
+        rfound = base_str.IndexOf(end_str, Math.Max(lfound, 0))
 
         lfound = IIf(lfound = -1, 0, lfound + start_str.Length)
         rfound = IIf(rfound = -1, base_str.Length - 1, rfound)
@@ -1968,6 +1968,15 @@ Partial Module modMain
         For i = 1 To MAX_IMPS
             ' Placeholder for an empty implant slot: an I_ITEM at QL 1 with no clusters.
             equip(i) = "    <I_ITEM>" & ControlChars.NewLine & "        <QL>1</QL>" & ControlChars.NewLine & "    </I_ITEM>" & ControlChars.NewLine
+        Next
+
+        'reset the implants the same way, so an empty implant slot has a name and a second dump
+        'starts from empty slots
+        For i = 1 To MAX_IMPS
+            implant_list(i, ITEM_QL) = "0"
+            implant_list(i, LO_AOID) = "0"
+            implant_list(i, HI_AOID) = "0"
+            implant_list(i, EQ_NAME) = "EMPTY"
         Next
 
         'reset the equipment
