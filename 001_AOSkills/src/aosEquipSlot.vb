@@ -277,9 +277,9 @@ Friend Class aosEquipSlot
         If lo_aoid > 0 And Not fmPDoll Is Nothing Then
             icon_file = getIcon(Me.LO_AOID).ToString
             Try
-                img = New Bitmap(home_dir & "\icons\" & icon_file & ".png")
+                img = New Bitmap(IO.Path.Combine(home_dir, "icons", icon_file & ".png"))
             Catch ex As System.ArgumentException
-                img = New Bitmap(home_dir & "\default.png")
+                img = New Bitmap(IO.Path.Combine(home_dir, "default.png"))
             End Try
             SetImage(img)
             ' The icon comes from LO_AOID, but the displayed name comes from HI_AOID.

@@ -183,6 +183,14 @@ Module modPerks
     End Class
 #End Region
 
+    ''' <summary>
+    ''' Perk AOIDs that LoadPerks leaves out: items that share the perk layout but are no perk a
+    ''' character can take.
+    ''' </summary>
+    Public Function LoadExceptionPerks() As List(Of Integer)
+        Return New List(Of Integer) From {211101}
+    End Function
+
     Public Sub LoadPerks()
         Dim tmpAOID(999) As Integer
         Dim tmpName(999) As String

@@ -584,6 +584,13 @@ Module modSQLite
     ''' effects of types 20, 22 and 53. mod_type 3 reads hook 26 type 53 effects plus hook 0 type
     ''' 183 effects. Any failure gives "".
     ''' </summary>
+    ''' <summary>
+    ''' The mod_type of getStrModifiersByType for the on-use (hook 0) effects.
+    ''' </summary>
+    Public Enum EffectTypes
+        Deltas = 2
+    End Enum
+
     Function getStrModifiersByType(ByVal aoid As Integer, ByVal mod_type As Integer, Optional ByVal convert As Boolean = True) As String
         Dim db_command As SQLiteCommand
         Dim db_reader As SQLiteDataReader
@@ -1140,6 +1147,27 @@ Module modSQLite
     ''' Fills tblBuffList inside one transaction. Rows already in the table block new rows with the
     ''' same aoid and prof, which is why ResetAOSTable empties the table before calling this.
     ''' </summary>
+    ''' <summary>
+    ''' Buffs the cache leaves out although getBuffList returns them.
+    ''' </summary>
+    Function LoadExceptionBuffs() As List(Of Integer)
+        Return New List(Of Integer) From {400004}
+    End Function
+
+    ''' <summary>
+    ''' Buffs listed under another profession than their requirement names: aoid to profession.
+    ''' </summary>
+    Function LoadBuffsToMove() As Dictionary(Of Integer, Integer)
+        Return New Dictionary(Of Integer, Integer) From {{400005, 6}}
+    End Function
+
+    ''' <summary>
+    ''' Buffs getBuffList cannot find (usually FP buffs), added to the cache one by one.
+    ''' </summary>
+    Function LoadSpecialBuffs() As List(Of Integer)
+        Return New List(Of Integer) From {400006}
+    End Function
+
     Sub PopulateBuffCache()
         Dim aoid As Integer
         Dim db_command As SQLiteCommand
