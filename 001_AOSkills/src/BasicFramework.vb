@@ -110,9 +110,9 @@ Module modCyborgImplant
 
     Public Function checkSlotCyborgImplant(ByVal slot_id As Integer) As Boolean
 
-        ' Slots 0, 2, 9 and 11 are refused; they hold empty names in CyborgImplantName and 0 in
+        ' Slots 0, 2, 9, 11 and 12 are refused; they hold empty names in CyborgImplantName and 0 in
         ' CyborgImplantAOID.
-        If slot_id = 0 Or slot_id = 2 Or slot_id = 9 Or slot_id = 11 Then Return False
+        If slot_id = 0 Or slot_id = 2 Or slot_id = 9 Or slot_id = 11 Or slot_id = 12 Then Return False
         Return True
 
     End Function

@@ -912,6 +912,9 @@ Public Class aosImplantItem
         cmbFaded.SelectedIndex = 0
         cmbBright.SelectedIndex = 0
         cmbShiny.SelectedIndex = 0
+        ' The symbiant goes too, or the locked slot would take it back, above its new QL limit,
+        ' when it next turns to S.
+        If cmbSymbSpirit.Items.Count > 0 Then cmbSymbSpirit.SelectedIndex = 0
         ' Profession 0 is not 11 and the type is now I, so the setter neither changes the type nor
         ' rebuilds the symbiant list.
         ProfessionID = 0

@@ -325,7 +325,7 @@ Partial Public Class frmMain
 
             updatePerks()
 
-            fmBene.ProcessAllBenefits()
+            fmBene.UpdateMisc()
 
             noRecalc = tmp_nr
             recalcIP()

@@ -60,7 +60,8 @@ Public Class frmPaperDoll
         lstIcons.Items.Clear()
 
         resetCombinedModArrays()
-        calculateTotalModifiers(combinedSkillMods, combinedAttributeMods, combinedHPNPMods, combinedOtherStats, l_slot_number)
+        ' The selected slot's own item is left out of the totals its requirements are checked against.
+        calculateTotalModifiers(combinedSkillMods, combinedAttributeMods, combinedHPNPMods, combinedOtherStats, aosEquipSlot.SelectedEquipSlot.SelectedSlot - 1)
 
         rs = getPageBySlot(l_page_name, l_slot_number)
         If IsNothing(rs) Then

@@ -119,20 +119,18 @@ Module modCharacterFiles
             Dim item As aosImplantItem = impA(CInt(imp.GetAttribute("ID")))
             Select Case imp.GetAttribute("TYPE")
                 Case "I"
-                    item.setType("I")
-                    item.QL = CInt(imp.GetAttribute("QL"))
                     item.setElement("Shiny", imp.GetAttribute("SHINY"))
                     item.setElement("Bright", imp.GetAttribute("BRIGHT"))
                     item.setElement("Faded", imp.GetAttribute("FADED"))
                 Case "A"
-                    item.QL = CInt(imp.GetAttribute("QL"))
                     item.setElement("EOE", "")
                 Case "C"
-                    item.QL = CInt(imp.GetAttribute("QL"))
                     item.setElement("CI", "")
                 Case Else
                     item.setElement("", imp.GetAttribute("SYMB"))
             End Select
+            ' The elements set the highest QL the character can wear; the QL stays within it.
+            If imp.GetAttribute("TYPE") <> "S" Then item.QL = Math.Min(CInt(imp.GetAttribute("QL")), item.MaxQL)
         Next
 
         loadingData = False

@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The dump readers' rules: every section must consume exactly its own bytes.
 Public Class DumpReaderTests
     Public Sub New()

@@ -1,0 +1,229 @@
+Imports System.Threading
+Imports System.Xml
+
+' Starts the program through modMain.Main on its own window thread, in a home folder holding the
+' item database made from the same SQL text and the program's data files. Tests run their steps on
+' that thread.
+Public Class AOSkillsFixture
+    Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "aos_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Home)
+        Using c As New Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Home, "aoitems.db"))
+            c.Open()
+            Using cmd = c.CreateCommand()
+                cmd.CommandText = File.ReadAllText("aoitems.sql")
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Directory.CreateDirectory(Path.Combine(Home, "icons"))
+        For Each f In {"perks_with_actions.csv", "aoskills_prefs.xml", "default.png"}.Concat(Directory.GetFiles("icons"))
+            File.Copy(f, Path.Combine(Home, f))
+        Next
+        ChDir(Home)
+        Dim ui As New Thread(AddressOf Main) With {.IsBackground = True}
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Dim waited = 0
+        While (fmMain Is Nothing OrElse Not fmMain.IsHandleCreated OrElse initApp) And waited < 600
+            Thread.Sleep(100)
+            waited += 1
+        End While
+    End Sub
+End Class
+
+Public Class AOSkillsTests
+    Implements IClassFixture(Of AOSkillsFixture)
+
+    Private ReadOnly home As String
+
+    Public Sub New(fixture As AOSkillsFixture)
+        home = fixture.Home
+        Run(Sub() ResetChar())
+    End Sub
+
+    Private Shared Sub Run(action As Action)
+        fmMain.Invoke(action)
+    End Sub
+
+    Private Function Write(name As String, text As String) As String
+        Dim f = Path.Combine(home, name)
+        File.WriteAllText(f, text)
+        Return f
+    End Function
+
+    ' A character with something in every part the character file holds.
+    Private Shared Sub BuildCharacter()
+        fmMain.NudLevelValue = 60
+        fmMain.ProfIndex = 0
+        fmMain.BreedIndex = 1
+        attrCA(0).Improvement = 20
+        skillsCA(22).Improvement = 100
+        AddPerk(SLPerks, GetPerkIndex(SLPerks, "Sample Gunslinger", 1))
+        AddPerk(SLPerks, GetPerkIndex(SLPerks, "Sample Gunslinger", 2))
+        ConfigurePerks()
+        fmBuff.SetBuffs(New ArrayList From {"Sample Composite Attribute Boost"})
+        fmBene.SetBenefits(New ArrayList From {"Swimming Pool @ QL100"})
+        fmPDoll.Equipment(6).SetItem(300001, 300002, 50)
+        UpdateStats(0)
+        impA(1).setElement("Shiny", "Sense")
+        impA(1).setElement("Bright", "Treatment")
+        impA(1).setElement("Faded", "Pistol")
+        impA(1).QL = impA(1).MaxQL
+        impA(9).setElement("", "Right Hand Symbiant, Control Unit Alpha (QL150)")
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndOpen_CharacterComesBackUnchanged()
+        Dim first = Path.Combine(home, "first.xml"), second = Path.Combine(home, "second.xml")
+        Dim pistol = 0
+        Run(Sub()
+                BuildCharacter()
+                pistol = CInt(skillsCA(22).Value)
+                saveDataNew(first)
+                ResetChar()
+                loadDataNew(first)
+                saveDataNew(second)
+            End Sub)
+
+        Assert.Equal(File.ReadAllText(first), File.ReadAllText(second))
+        Dim doc As New XmlDocument
+        doc.Load(second)
+        Assert.Equal("Sense", doc.SelectSingleNode("/CHAR/IMPLANTS/IMPLANT[@ID='1']/@SHINY").Value)
+        Assert.Equal(2, doc.SelectNodes("/CHAR/PERKS/PERK").Count)
+        Assert.Equal("Swimming Pool Body Dev @ QL100", doc.SelectSingleNode("/CHAR/BENEFITS/BENEFITNAME").InnerText)
+        Run(Sub() Assert.Equal(pistol, CInt(skillsCA(22).Value)))
+    End Sub
+
+    <Fact>
+    Public Sub Open_ReadsTheCharacterFileCharacterParserWrites()
+        Dim f = Write("character_x.xml", "<?xml version=""1.0"" encoding=""utf-8"" standalone=""yes""?><CHAR><LEVEL>100</LEVEL><ALIENTITLE>2</ALIENTITLE><PROF>0</PROF><BREED>0</BREED>" &
+            "<ATTR ID=""0"" NAME=""Strength""><IP>40</IP></ATTR><SKILL ID=""22"" NAME=""Pistol""><IP>5</IP></SKILL>" &
+            "<PERKS><PERK NAME=""Sample Gunslinger"" NUM=""1"" /><PERK NAME=""Sample Gunslinger"" NUM=""2"" /></PERKS><AIPERKS><AIPERK NAME=""Alien Technology Expertise"" NUM=""1"" /></AIPERKS>" &
+            "<RESEARCH><LEPERK NAME=""Sample Research Pistol"" NUM=""1"" /></RESEARCH><BUFFS /><BENEFITS><BENEFITNAME>Swimming Pool @ QL100</BENEFITNAME></BENEFITS>" &
+            "<EQUIPMENT><SLOT ID=""6"" LO_AOID=""300001"" HI_AOID=""300002"" QL=""100"" /><SLOT ID=""7"" LO_AOID=""0"" HI_AOID=""0"" QL=""0"" /></EQUIPMENT>" &
+            "<IMPLANTS><IMPLANT ID=""0"" QL=""0"" TYPE=""S"" SYMB=""EMPTY (QL0)"" /><IMPLANT ID=""1"" QL=""100"" TYPE=""I"" SHINY=""Sense"" BRIGHT=""Treatment"" FADED=""Pistol"" />" &
+            "<IMPLANT ID=""9"" QL=""150"" TYPE=""S"" SYMB=""Right Hand Symbiant, Control Unit Alpha (QL150)"" /></IMPLANTS></CHAR>")
+
+        Run(Sub()
+                loadDataNew(f)
+                Assert.Equal(100, fmMain.NudLevelValue)
+                Assert.Equal(40, attrCA(0).Improvement)
+                Assert.Equal(5, skillsCA(22).Improvement)
+                Assert.Equal(2, CountSelectedPerks(SLPerks, "Sample Gunslinger"))
+                Assert.Equal(1, CountAllSelectedPerks(AIPerks))
+                Assert.Equal(1, CountAllSelectedPerks(LEPerks))
+                Assert.Equal(300001, fmPDoll.Equipment(6).LO_AOID)
+                Assert.Equal("Sense", impA(1).ShinyCluster)
+                Assert.Equal("Right Hand Symbiant, Control Unit Alpha (QL150)", impA(9).SymbiantOrSpirit)
+                ' The perks, the pistol and the pool all add to the skills.
+                Assert.True(skillsCA(22).Perk > 0)
+                Assert.True(skillsCA(22).Other > 0)
+                Assert.True(skillsCA(0).Misc > 0)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OpenRawData_TakesTheTrainedPartOfAbsoluteValues()
+        Dim f = Write("data_x.xml", "<CHAR><LEVEL>50</LEVEL><AILEVEL>0</AILEVEL><PROF>12</PROF><BREED>3</BREED>" &
+            "<ATTR ID=""0"" NAME=""Strength""><IP>100</IP></ATTR><SKILL ID=""22"" NAME=""Pistol""><IP>10</IP></SKILL>" &
+            "<EQUIPMENT><SLOT ID=""6"" QL=""80"" LO_AOID=""300001"" HI_AOID=""300002"">Sample Pistol</SLOT><SLOT ID=""18"" QL=""0"" LO_AOID=""0"" HI_AOID=""0"">EMPTY</SLOT></EQUIPMENT><IMPLANTS /></CHAR>")
+
+        Run(Sub()
+                loadRawData(f)
+                Assert.Equal(80, fmPDoll.Equipment(6).QL)
+                Assert.Equal(12, fmMain.ProfIndex)
+                Assert.Equal(100, attrCA(0).Unbuffed)
+                Assert.Equal(10, skillsCA(22).Unbuffed)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PerksSaveAndLoad_RestoreTheSelection()
+        Dim f = Path.Combine(home, "x.perk")
+        Run(Sub()
+                fmMain.NudLevelValue = 60
+                AddPerk(SLPerks, GetPerkIndex(SLPerks, "Sample Gunslinger", 1))
+                AddPerk(LEPerks, GetPerkIndex(LEPerks, "Sample Research Pistol", 1))
+                saveData_Perk(f)
+                ClearPerks()
+                loadData_Perk(f)
+                Assert.Equal(1, CountSelectedPerks(SLPerks, "Sample Gunslinger"))
+                Assert.Equal(1, CountAllSelectedPerks(LEPerks))
+                Assert.Equal(60, fmMain.NudLevelValue)
+            End Sub)
+        Assert.Contains("<RESEARCH NAME=""Sample Research Pistol"">1</RESEARCH>", File.ReadAllText(f))
+    End Sub
+
+    <Fact>
+    Public Sub OrgBenefits_LoadShortNamesAndSaveThemBack()
+        Dim f = Write("orginfo_x.org", "<ORGBENEFIT><ITEM QL=""100"" NAME=""Swimming Pool"" ID=""5"" /><ITEM QL=""150"" NAME=""Guardian Conductor of Will"" ID=""52"" /></ORGBENEFIT>")
+        Dim saved = Path.Combine(home, "saved.org")
+        Run(Sub()
+                loadData_Misc(f)
+                Assert.Equal(2, fmBene.lstSelected.Items.Count)
+                Assert.True(attrCA(5).Misc > 0)
+                saveData_Misc(saved)
+            End Sub)
+        Assert.Contains("NAME=""Swimming Pool Body Dev""", File.ReadAllText(saved))
+        Assert.Contains("QL=""150"" NAME=""Guardian Conductor of Will""", File.ReadAllText(saved))
+    End Sub
+
+    <Fact>
+    Public Sub LevelChanges_DoNotPileUpOrgBenefits()
+        Run(Sub()
+                fmBene.SetBenefits(New ArrayList From {"Swimming Pool @ QL100"})
+                Dim bodyDev = skillsCA(0).Misc
+                fmMain.NudLevelValue = 20
+                fmMain.NudLevelValue = 30
+                Assert.True(bodyDev > 0)
+                Assert.Equal(bodyDev, skillsCA(0).Misc)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PaperDoll_LeavesTheSelectedSlotsItemOutOfItsRequirements()
+        Run(Sub()
+                fmPDoll.Equipment(6).SetItem(300001, 300002, 200)
+                fmPDoll.Equipment(1).SetItem(300011, 300012, 200)
+                UpdateStats(0)
+                Dim click = GetType(frmPaperDoll).Assembly.GetType("AOSkills.aosEquipSlot").GetMethod("pbSlot_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                click.Invoke(fmPDoll.Equipment(6), {Nothing, EventArgs.Empty})
+                ' The pistol in WEAPON_R is left out; the HUD in HUD2 still counts.
+                Assert.Equal(0, combinedSkillMods(22, 0))
+                Assert.True(combinedSkillMods(64, 0) > 0)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CyborgImplants_OnlyOnSlotsThatHaveOne()
+        For slot = 0 To 12
+            Assert.Equal(CyborgImplantAOID(0, slot) <> 0, checkSlotCyborgImplant(slot))
+        Next
+        Run(Sub()
+                fmMain.BreedIndex = 3
+                impA(12).setElement("", SEL_STRING)
+                impA(12).setType("C")
+                Assert.NotEqual("C", impA(12).SorI)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Rules_PerkPointsAndRequirements()
+        Assert.Equal(4, GetNumberOfSLPerks(47))
+        Assert.Equal(25, GetNumberOfSLPerks(205))
+        Run(Sub()
+                fmMain.ProfIndex = 12
+                fmMain.NudLevelValue = 10
+                ' Level must be above the value; a profession entry passes when any one matches.
+                Assert.True(compareReqToChar(New Integer(,) {{54, 60, 60}, {9, 1, 6}, {0, 0, 0}}))
+                Assert.False(compareReqToChar(New Integer(,) {{54}, {10}, {0}}))
+                Assert.False(compareReqToChar(New Integer(,) {{60}, {6}, {0}}))
+                ' Pistol (112) must exceed the value, counting the trained part.
+                skillsCA(22).Improvement = 10
+                Dim pistol = CInt(skillsCA(22).NakedValue)
+                Assert.True(compareReqToChar(New Integer(,) {{112}, {pistol - 1}, {0}}))
+                Assert.False(compareReqToChar(New Integer(,) {{112}, {pistol}, {0}}))
+            End Sub)
+    End Sub
+End Class
