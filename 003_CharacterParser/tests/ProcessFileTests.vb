@@ -56,7 +56,7 @@ Public Class ProcessFileTests
         d.I(42).Skip(12).I(235019, 235019, 150).Skip(4)
         d.Count(1).I(12345).Count(0).I(0, 0, 0, 0, 0, 0)
         d.Count(1).I(168, 77)
-        d.Count(10).I(16, 46, 17, 26, 18, 20, 19, 36, 20, 16, 21, 26, 112, 305, 4, 1, 54, 100, 60, 6)
+        d.Count(11).I(16, 46, 17, 26, 18, 20, 19, 36, 20, 16, 21, 26, 112, 305, 4, 1, 54, 100, 60, 6, 169, 3)
         d.Count(0).Count(0).I(0).I(0).Count(0).Count(0)
         d.Count(6).I(210901, 0, 0, 0, 210902, 0, 0, 0, 210903, 0, 0, 5, 247748, 0, 0, 0, 260901, 0, 0, 0, 999999, 0, 0, 0)
         d.Save(Path.Combine(home, "binfiles", name))
@@ -94,6 +94,7 @@ Public Class ProcessFileTests
         Dim doc = Convert("fullsync_Ann.bin")
 
         Assert.Equal("100", doc.SelectSingleNode("/CHAR/LEVEL").InnerText)
+        Assert.Equal("3", doc.SelectSingleNode("/CHAR/ALIENTITLE").InnerText)
         Assert.Equal("0", doc.SelectSingleNode("/CHAR/PROF").InnerText)
         Assert.Equal("40", doc.SelectSingleNode("/CHAR/ATTR[@NAME='Strength']/IP").InnerText)
         Assert.Equal("300", doc.SelectSingleNode("/CHAR/SKILL[@NAME='Pistol']/IP").InnerText)
@@ -125,7 +126,7 @@ Public Class ProcessFileTests
         Convert("fullsync_Ann.bin")
         Dim d As New Dump
         d.Skip(33).Count(0).Count(0).Count(0).I(0, 0, 0, 0, 0, 0).Count(0)
-        d.Count(9).I(16, 46, 17, 26, 18, 20, 19, 36, 20, 16, 21, 26, 4, 2, 54, 5, 60, 1)
+        d.Count(10).I(16, 46, 17, 26, 18, 20, 19, 36, 20, 16, 21, 26, 4, 2, 54, 5, 60, 1, 169, 0)
         d.Count(0).Count(0).I(0).I(0).Count(0).Count(0).Count(0)
         d.Save(Path.Combine(home, "binfiles", "Bo.bin"))
 
