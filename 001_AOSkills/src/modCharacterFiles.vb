@@ -37,13 +37,18 @@ Module modCharacterFiles
         Return list
     End Function
 
+    Private Function openRoot(ByVal filename As String) As XmlElement
+        Dim doc As New XmlDocument
+        doc.Load(filename)
+        Return doc.DocumentElement
+    End Function
+
     ''' <summary>
     ''' Level, profession and breed come first, since a profession or breed change rebuilds the perk
     ''' lists and the level caps every improvement. loadingData keeps those changes from clearing
     ''' the perks that are loaded next.
     ''' </summary>
     Private Sub loadCharacterBase(ByVal root As XmlElement, ByVal ai_title As String)
-        ResetChar()
         loadingData = True
         fmMain.NudLevelValue = CInt(root("LEVEL").InnerText)
         fmMain.NudAlienTitleValue = CInt(root(ai_title).InnerText)
@@ -85,10 +90,9 @@ Module modCharacterFiles
     End Sub
 
     Public Sub loadDataNew(ByVal filename As String)
-        Dim doc As New XmlDocument
-        doc.Load(filename)
-        Dim root As XmlElement = doc.DocumentElement
+        Dim root As XmlElement = openRoot(filename)
 
+        ResetChar()
         loadCharacterBase(root, "ALIENTITLE")
         For Each a As XmlElement In root.SelectNodes("ATTR")
             attrCA(CInt(a.GetAttribute("ID"))).Improvement = CInt(a("IP").InnerText)
@@ -219,10 +223,9 @@ Module modCharacterFiles
     ''' trickle-down, which follows the attributes, so attributes go first.
     ''' </summary>
     Public Sub loadRawData(ByVal filename As String)
-        Dim doc As New XmlDocument
-        doc.Load(filename)
-        Dim root As XmlElement = doc.DocumentElement
+        Dim root As XmlElement = openRoot(filename)
 
+        ResetChar()
         loadCharacterBase(root, "AILEVEL")
         For Each a As XmlElement In root.SelectNodes("ATTR")
             Dim i As Integer = CInt(a.GetAttribute("ID"))
@@ -244,15 +247,9 @@ Module modCharacterFiles
     End Sub
 
     Public Sub loadData_Perk(ByVal filename As String)
-        Dim doc As New XmlDocument
-        doc.Load(filename)
-        Dim root As XmlElement = doc.DocumentElement
+        Dim root As XmlElement = openRoot(filename)
 
-        loadingData = True
-        fmMain.NudLevelValue = CInt(root("LEVEL").InnerText)
-        fmMain.NudAlienTitleValue = CInt(root("AILEVEL").InnerText)
-        fmMain.ProfIndex = CInt(root("PROF").InnerText)
-        fmMain.BreedIndex = CInt(root("BREED").InnerText)
+        loadCharacterBase(root, "AILEVEL")
         ClearPerks()
         For Each p As XmlElement In root.SelectNodes("PERK")
             selectPerk(SLPerks, p.GetAttribute("NAME"), p.InnerText)
@@ -282,11 +279,9 @@ Module modCharacterFiles
     End Sub
 
     Public Sub loadData_Misc(ByVal filename As String)
-        Dim doc As New XmlDocument
         Dim benefits As New ArrayList
-        doc.Load(filename)
 
-        For Each item As XmlElement In doc.DocumentElement.SelectNodes("ITEM")
+        For Each item As XmlElement In openRoot(filename).SelectNodes("ITEM")
             benefits.Add(item.GetAttribute("NAME") & " @ QL" & item.GetAttribute("QL"))
         Next
         fmBene.SetBenefits(benefits)

@@ -5,7 +5,9 @@ Imports System.Xml
 ' item database made from the same SQL text and the program's data files. Tests run their steps on
 ' that thread.
 Public Class AOSkillsFixture
+    Implements IDisposable
     Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "aos_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly ui As New Thread(AddressOf Main) With {.IsBackground = True}
 
     Public Sub New()
         Directory.CreateDirectory(Home)
@@ -21,7 +23,6 @@ Public Class AOSkillsFixture
             File.Copy(f, Path.Combine(Home, f))
         Next
         ChDir(Home)
-        Dim ui As New Thread(AddressOf Main) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         Dim waited = 0
@@ -29,6 +30,15 @@ Public Class AOSkillsFixture
             Thread.Sleep(100)
             waited += 1
         End While
+    End Sub
+
+    ' Closes the main window as a user would after saving, so Main returns.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        fmMain.Invoke(Sub()
+                          hasChanges = False
+                          fmMain.Close()
+                      End Sub)
+        ui.Join(30000)
     End Sub
 End Class
 
