@@ -219,10 +219,19 @@ Public Class AOSkillsTests
     End Sub
 
     <Fact>
-    Public Sub Rules_PerkPointsAndRequirements()
+    Public Sub Rules_IPCostPerkPointsAndRequirements()
         Assert.Equal(4, GetNumberOfSLPerks(47))
         Assert.Equal(25, GetNumberOfSLPerks(205))
         Run(Sub()
+                ' Trained points are charged against the level's pool; above the cap they are cut back.
+                fmMain.BreedIndex = 0
+                attrCA(0).Improvement = 2
+                recalcIP()
+                Assert.Equal(CStr(calcIP(1) - calcTotalAttrCost(2, 0, 0)), fmMain.LblIPText)
+                attrCA(0).Improvement = 50
+                recalcIP()
+                Assert.Equal(attrCap(1, 0, 0), attrCA(0).Improvement)
+
                 fmMain.ProfIndex = 12
                 fmMain.NudLevelValue = 10
                 ' Level must be above the value; a profession entry passes when any one matches.
@@ -235,5 +244,18 @@ Public Class AOSkillsTests
                 Assert.True(compareReqToChar(New Integer(,) {{112}, {pistol - 1}, {0}}))
                 Assert.False(compareReqToChar(New Integer(,) {{112}, {pistol}, {0}}))
             End Sub)
+    End Sub
+    <Fact>
+    Public Sub Logging_WritesToTheLogsFolderBesideTheProgram()
+        Dim logs = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "logs")
+        Directory.CreateDirectory(logs)
+        Run(Sub()
+                fmMain.meLoggingToggle.PerformClick()
+                fmPDoll.Reset()
+                fmMain.meLoggingToggle.PerformClick()
+            End Sub)
+        Dim text = File.ReadAllText(Path.Combine(logs, "unknown.log"))
+        Assert.Contains("| Character : unknown at 1", text)
+        Assert.Contains("ALL RESET", text)
     End Sub
 End Class
