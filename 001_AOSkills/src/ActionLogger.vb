@@ -10,6 +10,7 @@ Public Class ActionLogger
         ' Appends to logs\<character name>.log beside the executable. The logs folder must already
         ' exist, or StreamWriter throws. The character name is used in the file name unchanged.
         prvLogFile = New StreamWriter(strApplicationPath & Path.DirectorySeparatorChar & "logs" & Path.DirectorySeparatorChar & strCharName & ".log", True)
+        prvLogFile.AutoFlush = True
         prvLogFile.WriteLine("")
         prvLogFile.WriteLine("+--------------------------------------------------------------------")
         prvLogFile.WriteLine("| Character : " & strCharName & " at " & intLevel)
@@ -21,8 +22,8 @@ Public Class ActionLogger
     End Sub
 
     Public Sub Close()
-        ' Close clears the writer, so a second call does nothing. AutoFlush is not set, so lines
-        ' may stay buffered until Close.
+        ' Close clears the writer, so a second call does nothing. AutoFlush is set, so each line
+        ' is in the file as soon as it is written.
         If Not (IsNothing(prvLogFile)) Then
             prvLogFile.Close()
             prvLogFile = Nothing

@@ -116,7 +116,7 @@ Friend Class aosPerkCheckbox
                     For myPrereqIndex As Integer = 0 To myIndex
                         If Not prvCheckboxArray.Item(myPrereqIndex).chkControl.Checked Then
                             prvCheckboxArray.Item(myPrereqIndex).chkControl.Checked = True
-                            If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.LogPerk(prvCheckboxArray.Item(myPrereqIndex).Name, False, True)
+                            If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.LogPerk(prvCheckboxArray.Item(myPrereqIndex).ItemName, False, True)
                             AddPerk(prvPerkArray, prvCheckboxArray.Item(myPrereqIndex).ItemID)
                         End If
                     Next
@@ -134,7 +134,7 @@ Friend Class aosPerkCheckbox
                 For myPrereqIndex As Integer = (myIndex + 1) To prvCheckboxArray.Count - 1
                 If Me.prvCheckboxArray.Item(myPrereqIndex).chkControl.Checked Then
                     prvCheckboxArray.Item(myPrereqIndex).chkControl.Checked = False
-                    If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.LogPerk(prvCheckboxArray.Item(myPrereqIndex).Name, True, False)
+                    If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.LogPerk(prvCheckboxArray.Item(myPrereqIndex).ItemName, True, False)
                     RemPerk(prvPerkArray, prvCheckboxArray.Item(myPrereqIndex).ItemID)
                 End If
                 Next

@@ -112,6 +112,7 @@ Public Class frmBuffs
             ' The Selected flag keeps the buff out of later lstAvailable rebuilds.
             If tmpBuff IsNot Nothing Then tmpBuff.Selected = True
             prv_AdjustBuffs(mods, 1)
+            recalcIP()
         End If
     End Sub
 
@@ -151,6 +152,7 @@ Public Class frmBuffs
             ' does not list it before it is added again.
             If thisBuff IsNot Nothing Then thisBuff.Selected = False
             prv_AdjustBuffs(mods, -1)
+            recalcIP()
         End If
     End Sub
     Private Sub lstAvailable_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstAvailable.SelectedIndexChanged

@@ -330,6 +330,7 @@ Partial Public Class frmMain
             noRecalc = tmp_nr
             recalcIP()
 
+            If Not IsNothing(LoggingHandle) And lastLevel <> Convert.ToInt32(nudLevel.Value) Then LoggingHandle.LogLevel(lastLevel, Convert.ToInt32(nudLevel.Value))
         End If
 
         ' Record the level just handled so the next change compares against it. Enter also
@@ -347,7 +348,6 @@ Partial Public Class frmMain
         ' not handled, so the full level update runs now.
         If lastLevel <> Convert.ToInt32(nudLevel.Value) Then
             nudLevel_ValueChanged(sender, e)
-            If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.LogLevel(lastLevel, Convert.ToInt32(nudLevel.Value))
         End If
     End Sub
 
@@ -628,6 +628,7 @@ Partial Public Class frmMain
         ret = tmp.ShowDialog()
 
         ' Printing starts only if the dialog returns OK.
+        sePrintDocument.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
         If ret = Windows.Forms.DialogResult.OK Then sePrintDocument.Print()
     End Sub
 

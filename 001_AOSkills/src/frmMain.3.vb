@@ -15,7 +15,7 @@ Partial Public Class frmMain
         tmpStr &= " | Implant: " & fixWidth(itm.Implant, 4)
         tmpStr &= " | Buff: " & fixWidth(itm.Buff, 4)
         tmpStr &= " | Equip: " & fixWidth(itm.Other, 4)
-        tmpStr &= " | Perk: " & fixWidth(itm.Perk, 4) & ")"
+        tmpStr &= " | Perk: " & fixWidth(itm.Perk, 4)
         tmpStr &= " | Org: " & fixWidth(itm.Misc, 4) & ")"
 
         formatItem = tmpStr
@@ -31,7 +31,7 @@ Partial Public Class frmMain
         tmpStr &= " | Implant: " & fixWidth(itm.Implant, 4)
         tmpStr &= " | Buff: " & fixWidth(itm.Buff, 4)
         tmpStr &= " | Equip: " & fixWidth(itm.Other, 4)
-        tmpStr &= " | Perk: " & fixWidth(itm.Perk, 4) & ")"
+        tmpStr &= " | Perk: " & fixWidth(itm.Perk, 4)
         tmpStr &= " | Org: " & fixWidth(itm.Misc, 4) & ")"
 
         formatItem2 = tmpStr

@@ -258,4 +258,50 @@ Public Class AOSkillsTests
         Assert.Contains("| Character : unknown at 1", text)
         Assert.Contains("ALL RESET", text)
     End Sub
+
+    <Fact>
+    Public Sub Logging_RecordsLevelPerkAndSkillChangesAsTheyHappen()
+        Dim log = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "logs", "unknown.log")
+        Directory.CreateDirectory(Path.GetDirectoryName(log))
+        Dim start = If(File.Exists(log), New FileInfo(log).Length, 0)
+        Run(Sub()
+                fmMain.meLoggingToggle.PerformClick()
+                fmMain.NudLevelValue = 50
+                fmMain.lstPerks.SelectedIndex = fmMain.lstPerks.FindString("Sample Gunslinger")
+                perkCA.Item(3).chkControl.Checked = True
+                attrCA(0).nudBasicSkill.Value += 3
+            End Sub)
+        ' Read while logging is still on, as after File > Exit, which ends without closing it.
+        Dim text As String
+        Using r As New StreamReader(New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            r.BaseStream.Position = start
+            text = r.ReadToEnd()
+        End Using
+        Run(Sub() fmMain.meLoggingToggle.PerformClick())
+        Assert.Contains("Changed Level from 1 to 50", text)
+        Assert.Contains("CHANGED PERK Sample Gunslinger 1 from False to True", text)
+        Assert.Contains("CHANGED PERK Sample Gunslinger 4 from False to True", text)
+        Assert.DoesNotContain("aosPerkCheckbox", text)
+        Assert.Contains("CHANGED SKILL", text)
+    End Sub
+
+    <Fact>
+    Public Sub ManageBuffs_AddingAndRemovingRecalculatesTrickleDownAndHealth()
+        Run(Sub()
+                Dim health = hpCA.Value, trickle = skillsCA(0).TrickleDown
+                fmMain.meManageBuffs.PerformClick()
+                For p = 0 To fmBuff.cmbProfSelector.Items.Count - 1
+                    fmBuff.cmbProfSelector.SelectedIndex = p
+                    If fmBuff.lstAvailable.FindStringExact("Sample Composite Attribute Boost") >= 0 Then Exit For
+                Next
+                fmBuff.lstAvailable.SelectedIndex = fmBuff.lstAvailable.FindStringExact("Sample Composite Attribute Boost")
+                fmBuff.cmdLoadBuff.PerformClick()
+                Assert.True(skillsCA(0).TrickleDown > trickle)
+                Assert.True(hpCA.Value > health)
+                fmBuff.lstSelected.SelectedIndex = 0
+                fmBuff.cmdUnloadBuff.PerformClick()
+                Assert.Equal(trickle, skillsCA(0).TrickleDown)
+                Assert.Equal(health, hpCA.Value)
+            End Sub)
+    End Sub
 End Class

@@ -111,6 +111,8 @@ Public Class frmMain
     Private Sub miNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles miNew.Click
 
         doReset()
+        currentFile = ""
+        Me.Text = My.Application.Info.Title & " : " & currentFile
 
     End Sub
 
@@ -175,10 +177,7 @@ Public Class frmMain
         answer = fdSaveAOSkills.ShowDialog(Me)
 
         If answer = Windows.Forms.DialogResult.OK Then
-            ' currentFile now holds the .imps path, so a later Save writes the .ih XML to that
-            ' path.
-            currentFile = fdSaveAOSkills.FileName
-            saveAOSkillsXML(currentFile)
+            saveAOSkillsXML(fdSaveAOSkills.FileName)
         End If
 
     End Sub
@@ -218,6 +217,7 @@ Public Class frmMain
         pd.Document = Me.sePrintDocument
         pa = pd.ShowDialog()
         If pa = Windows.Forms.DialogResult.OK Then
+            sePrintDocument.PrintController = New PrintControllerWithStatusDialog(New System.Drawing.Printing.StandardPrintController)
             sePrintDocument.Print()
         End If
 
@@ -393,26 +393,25 @@ Public Class frmMain
                 If impA(i).ShinyCluster.Substring(impA(i).ShinyCluster.Length - 1, 1) = "*" Then
                     ' The "A) ", "B) " and "C) " prefixes make the SortedList group Shiny before
                     ' Bright before Faded, with names alphabetical within each group.
-                    ' SortedList.Add raises ArgumentException if two slots produce the same key.
-                    ss.Add("A) Shiny Jobe Cluster (" & impA(i).ShinyCluster & ")", CStr(q))
+                    addShoppingLine(ss, "A) Shiny Jobe Cluster (" & impA(i).ShinyCluster & ")", q)
                 Else
-                    ss.Add("A) Shiny Cluster (" & impA(i).ShinyCluster & ")", CStr(q))
+                    addShoppingLine(ss, "A) Shiny Cluster (" & impA(i).ShinyCluster & ")", q)
                 End If
             End If
             If Not impA(i).BrightCluster = "                   ...                   " Then
                 q = Math.Ceiling(impA(i).QL * 0.84)
                 If impA(i).BrightCluster.Substring(impA(i).BrightCluster.Length - 1, 1) = "*" Then
-                    ss.Add("B) Bright Jobe Cluster (" & impA(i).BrightCluster & ")", CStr(q))
+                    addShoppingLine(ss, "B) Bright Jobe Cluster (" & impA(i).BrightCluster & ")", q)
                 Else
-                    ss.Add("B) Bright Cluster (" & impA(i).BrightCluster & ")", CStr(q))
+                    addShoppingLine(ss, "B) Bright Cluster (" & impA(i).BrightCluster & ")", q)
                 End If
             End If
             If Not impA(i).FadedCluster = "                   ...                   " Then
                 q = Math.Ceiling(impA(i).QL * 0.82)
                 If impA(i).FadedCluster.Substring(impA(i).FadedCluster.Length - 1, 1) = "*" Then
-                    ss.Add("C) Faded Jobe Cluster (" & impA(i).FadedCluster & ")", CStr(q))
+                    addShoppingLine(ss, "C) Faded Jobe Cluster (" & impA(i).FadedCluster & ")", q)
                 Else
-                    ss.Add("C) Faded Cluster (" & impA(i).FadedCluster & ")", CStr(q))
+                    addShoppingLine(ss, "C) Faded Cluster (" & impA(i).FadedCluster & ")", q)
                 End If
             End If
         Next i
@@ -425,6 +424,17 @@ Public Class frmMain
         Next d
 
 
+    End Sub
+
+    ''' <summary>
+    ''' A cluster that several slots need is listed once, with each slot's minimum QL.
+    ''' </summary>
+    Private Sub addShoppingLine(ByVal ss As SortedList, ByVal key As String, ByVal q As Integer)
+        If ss.Contains(key) Then
+            ss(key) = ss(key) & ", " & q
+        Else
+            ss.Add(key, CStr(q))
+        End If
     End Sub
 
     ''' <summary>
@@ -682,6 +692,9 @@ Public Class frmMain
                     ' Row j sits at 32 + j × (panel height + 8). With a 24-pixel panel, row 2
                     ' lands at 96.
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
+                    ' The row is taken, so a second panel with the same cluster gets the next one.
+                    sl(j) = ""
+                    Exit For
                 ElseIf shopA(i).ShinyCluster = "<no cluster>" AndAlso sl(j) = "XXX" & i Then
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
                 End If
@@ -715,6 +728,8 @@ Public Class frmMain
             For j = 0 To 12
                 If shopA(i).BrightCluster = sl(j) Then
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
+                    sl(j) = ""
+                    Exit For
                 ElseIf shopA(i).BrightCluster = "<no cluster>" AndAlso sl(j) = "XXX" & i Then
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
                 End If
@@ -747,6 +762,8 @@ Public Class frmMain
             For j = 0 To 12
                 If shopA(i).FadedCluster = sl(j) Then
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
+                    sl(j) = ""
+                    Exit For
                 ElseIf shopA(i).FadedCluster = "<no cluster>" AndAlso sl(j) = "XXX" & i Then
                     shopA(i).Top = 32 + (j * (shopA(0).Height + 8))
                 End If

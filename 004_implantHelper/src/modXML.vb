@@ -309,6 +309,7 @@ Module modXML
     End Try
 
     If passChecks Then
+      doReset()
       objFrmMain.cmbProfession.SelectedIndex = hasProf
       For am = 0 To 12
         If tType(am) = "I" Then

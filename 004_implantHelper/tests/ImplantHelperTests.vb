@@ -149,4 +149,61 @@ Public Class ImplantHelperTests
         doBuild()
         Assert.Equal("Pistol", impA(0).BrightCluster)
     End Sub
+
+    <Fact>
+    Public Sub ShoppingList_PrintsAndSortsAClusterThatTwoSlotsNeed()
+        impA(8).QL = 200
+        impA(8).setElement("Shiny", "Max Health")
+        impA(3).QL = 200
+        impA(3).setElement("Shiny", "Max Health")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+        Using page As New Drawing.Bitmap(850, 1100), g = Drawing.Graphics.FromImage(page)
+            GetType(frmMain).GetMethod("sePrintDocument_PrintPage", flags).Invoke(objFrmMain, {Nothing, New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), Nothing)})
+        End Using
+        GetType(frmMain).GetMethod("lblShiny_Click", flags).Invoke(objFrmMain, {Nothing, EventArgs.Empty})
+
+        Assert.Equal(13, Enumerable.Range(0, 13).Select(Function(i) shopA(i).Top).Distinct().Count())
+    End Sub
+
+    ' Answers the save dialog with the file name already set on it.
+    Private Shared Sub PressSave(sender As Object, e As EventArgs)
+        For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+            If f IsNot objFrmMain Then
+                For Each c In f.Controls.OfType(Of Windows.Forms.Button)().ToList()
+                    If c.Text.Replace("&", "") = "Save" Then c.PerformClick() : Return
+                Next
+            End If
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OpenNewAndSaveAsAOSkills_LeaveNoEarlierStateBehind()
+        impA(0).QL = 100
+        impA(0).setElement("Shiny", "Agility")
+        Dim layout = Path.Combine(home, "eye.ih"), export = Path.Combine(home, "eye.imps")
+        saveXML(layout)
+        impA(0).setElement("EOE", "")
+        loadXML(layout)
+        Assert.Equal("I", impA(0).SorI)
+        Assert.Equal("Agility", impA(0).ShinyCluster)
+
+        ' The export leaves Save writing the layout to its own file.
+        currentFile = layout
+        doBuild()
+        objFrmMain.fdSaveAOSkills.FileName = export
+        Using answer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+            AddHandler answer.Tick, AddressOf PressSave
+            objFrmMain.miSaveAsAOSkills.PerformClick()
+        End Using
+        Dim exported = File.ReadAllText(export)
+        objFrmMain.miSave.PerformClick()
+        Assert.Equal(exported, File.ReadAllText(export))
+
+        ' After New, Save does not write the empty layout over the last file.
+        Dim saved = File.ReadAllText(layout)
+        objFrmMain.miNew.PerformClick()
+        objFrmMain.miSave.PerformClick()
+        Assert.Equal(saved, File.ReadAllText(layout))
+    End Sub
 End Class
