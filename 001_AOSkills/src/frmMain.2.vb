@@ -627,8 +627,8 @@ Partial Public Class frmMain
         tmp.Document = sePrintDocument
         ret = tmp.ShowDialog()
 
-        ' Printing starts only if the dialog returns OK.
         sePrintDocument.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
+        ' Printing starts only if the dialog returns OK.
         If ret = Windows.Forms.DialogResult.OK Then sePrintDocument.Print()
     End Sub
 
