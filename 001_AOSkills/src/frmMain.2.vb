@@ -609,6 +609,7 @@ Partial Public Class frmMain
 
         tmp.Document = sePrintDocument
         tmp.ShowDialog()
+        sePrintDocument.PrintController = New StandardPrintController
 
     End Sub
 
@@ -627,9 +628,9 @@ Partial Public Class frmMain
         tmp.Document = sePrintDocument
         ret = tmp.ShowDialog()
 
-        sePrintDocument.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
         ' Printing starts only if the dialog returns OK.
         If ret = Windows.Forms.DialogResult.OK Then sePrintDocument.Print()
+        sePrintDocument.PrintController = New StandardPrintController
     End Sub
 
     Private Sub meExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles meExit.Click

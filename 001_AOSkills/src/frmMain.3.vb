@@ -225,10 +225,12 @@ Partial Public Class frmMain
         fdRes = fdOpenRawData.ShowDialog(Me)
 
         If fdRes = DialogResult.OK Then
-            ' currentFile is assigned only here, so it holds the last raw data file opened.
             currentFile = fdOpenRawData.FileName
 
             loadRawData(currentFile)
+            ' Raw data is an import, not a character file: Save goes through Save As.
+            currentFile = ""
+            Me.Text = My.Application.Info.Title
 
             ' Cleared after the load, so data that was just loaded is not reported as unsaved.
             hasChanges = False

@@ -146,6 +146,34 @@ Public Class AOSkillsTests
                 Assert.Equal(100, attrCA(0).Unbuffed)
                 Assert.Equal(10, skillsCA(22).Unbuffed)
             End Sub)
+
+        ' Save after the import goes through Save As (cancelled here), not over the raw data
+        ' or the character file opened before it.
+        Dim character = Path.Combine(home, "opened.xml")
+        Run(Sub()
+                saveDataNew(character)
+                hasChanges = False
+                fmMain.fdOpen.FileName = character
+                Answer(fmMain.meOpen, "Open")
+                fmMain.fdOpenRawData.FileName = f
+                Answer(fmMain.meOpenRawData, "Open")
+            End Sub)
+        Dim raw = File.ReadAllText(f), opened = File.ReadAllText(character)
+        Run(Sub() Answer(fmMain.meSave, "Cancel"))
+        Assert.Equal(raw, File.ReadAllText(f))
+        Assert.Equal(opened, File.ReadAllText(character))
+    End Sub
+
+    ' Clicks the menu item and presses the named button of the file dialog it opens.
+    Private Shared Sub Answer(item As Windows.Forms.MenuItem, button As String)
+        Using timer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+            AddHandler timer.Tick, Sub()
+                                       For Each c In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Except({fmMain}).SelectMany(Function(d) d.Controls.OfType(Of Windows.Forms.Button)()).ToList()
+                                           If c.Text.Replace("&", "") = button Then c.PerformClick() : Return
+                                       Next
+                                   End Sub
+            item.PerformClick()
+        End Using
     End Sub
 
     <Fact>

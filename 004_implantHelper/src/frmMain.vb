@@ -198,6 +198,7 @@ Public Class frmMain
 
         ppd.Document = Me.sePrintDocument
         ppd.ShowDialog()
+        sePrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController
 
     End Sub
 
@@ -217,8 +218,8 @@ Public Class frmMain
         pd.Document = Me.sePrintDocument
         pa = pd.ShowDialog()
         If pa = Windows.Forms.DialogResult.OK Then
-            sePrintDocument.PrintController = New PrintControllerWithStatusDialog(New System.Drawing.Printing.StandardPrintController)
             sePrintDocument.Print()
+            sePrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController
         End If
 
     End Sub
