@@ -69,75 +69,78 @@ Public Class RDBInterface
         Dim readValue As Integer = 0
         Dim BinaryData As Byte() = New Byte(34) {}
 
-        ReadStream.BaseStream.Seek(12, SeekOrigin.Begin)
-        idxDataSize = ReadStream.ReadInt32()
-        ReadStream.BaseStream.Seek(184, SeekOrigin.Begin)
-        ' The value at 184 is passed to ReadDataFile as the per-file data size, and the value at
-        ' 12 as the header size of later data files.
-        dataBlockOffset = ReadStream.ReadInt32()
-        ReadStream.BaseStream.Seek(72, SeekOrigin.Begin)
-        headerBlockSize = ReadStream.ReadInt32()
-        ReadStream.BaseStream.Seek(headerBlockSize, SeekOrigin.Begin)
+        Try
+            ReadStream.BaseStream.Seek(12, SeekOrigin.Begin)
+            idxDataSize = ReadStream.ReadInt32()
+            ReadStream.BaseStream.Seek(184, SeekOrigin.Begin)
+            ' The value at 184 is passed to ReadDataFile as the per-file data size, and the value at
+            ' 12 as the header size of later data files.
+            dataBlockOffset = ReadStream.ReadInt32()
+            ReadStream.BaseStream.Seek(72, SeekOrigin.Begin)
+            headerBlockSize = ReadStream.ReadInt32()
+            ReadStream.BaseStream.Seek(headerBlockSize, SeekOrigin.Begin)
 
-        ' Each block starts with the position of the next block. A zero position ends the walk
-        ' after the current block's descriptors.
-        While curBlockid > 0
-            curBlockid = ReadStream.ReadUInt32()
-            ReadStream.ReadInt32()
-            blockDescCount = ReadStream.ReadInt16()
+            ' Each block starts with the position of the next block. A zero position ends the walk
+            ' after the current block's descriptors.
+            While curBlockid > 0
+                curBlockid = ReadStream.ReadUInt32()
+                ReadStream.ReadInt32()
+                blockDescCount = ReadStream.ReadInt16()
 
-            ' Read 8 bytes unknown
-            ReadStream.ReadBytes(8)
+                ' Read 8 bytes unknown
+                ReadStream.ReadBytes(8)
 
-            ' Read ten bytes unknown
-            ReadStream.ReadBytes(10)
+                ' Read ten bytes unknown
+                ReadStream.ReadBytes(10)
 
-            While blockDescCount <> 0
-                curOffsetHigh = ReadStream.ReadUInt32()
-                curOffsetLow = ReadStream.ReadUInt32()
-                ' The 64-bit offset is stored high word first, so high 1 and low 16 give
-                ' 4294967312. The sum goes through Double, which stays exact below 2^53.
-                curOffset = CULng(curOffsetHigh * 4294967296.0 + curOffsetLow)
-                translatedHeaderSize = SwapEndian(ReadStream.ReadInt32())
+                While blockDescCount <> 0
+                    curOffsetHigh = ReadStream.ReadUInt32()
+                    curOffsetLow = ReadStream.ReadUInt32()
+                    ' The 64-bit offset is stored high word first, so high 1 and low 16 give
+                    ' 4294967312. The sum goes through Double, which stays exact below 2^53.
+                    curOffset = CULng(curOffsetHigh * 4294967296.0 + curOffsetLow)
+                    translatedHeaderSize = SwapEndian(ReadStream.ReadInt32())
 
-                BlockFlags = ReadStream.ReadInt32()
+                    BlockFlags = ReadStream.ReadInt32()
 
-                If translatedHeaderSize = lngRecType Then
-                    ' Read the binary header data
-                    BinaryData = ReadDataFile(34, dataBlockOffset, idxDataSize, curOffset)
-                    WriteLogStream.WriteLine(BitConverter.ToString(BinaryData))
-                    ' Determine the record length = "s3i"
-                    readValue = BitConverter.ToInt32(BinaryData, 18)
+                    If translatedHeaderSize = lngRecType Then
+                        ' Read the binary header data
+                        BinaryData = ReadDataFile(34, dataBlockOffset, idxDataSize, curOffset)
+                        WriteLogStream.WriteLine(BitConverter.ToString(BinaryData))
+                        ' Determine the record length = "s3i"
+                        readValue = BitConverter.ToInt32(BinaryData, 18)
 
-                    ' Dump the specified record species
-                    If readValue > 12 And readValue < 10012 And BinaryData(0) = 250 And BinaryData(1) = 250 Then
-                        ' This type is written from 10 bytes past the offset and 12 bytes shorter
-                        ' than the stored length. Every other type is written from 22 bytes past
-                        ' with the full length.
-                        If lngRecType = 1010008 Then
-                            readValue = readValue - 12
-                            WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 10))
-                            WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                        ' Dump the specified record species
+                        If readValue > 12 And readValue < 10012 And BinaryData(0) = 250 And BinaryData(1) = 250 Then
+                            ' This type is written from 10 bytes past the offset and 12 bytes shorter
+                            ' than the stored length. Every other type is written from 22 bytes past
+                            ' with the full length.
+                            If lngRecType = 1010008 Then
+                                readValue = readValue - 12
+                                WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 10))
+                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                            Else
+                                WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 22))
+                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 22) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                            End If
+                            WriteLogStream.Flush()
+                            blockCount = blockCount + 1
                         Else
-                            WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 22))
-                            WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 22) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                            WriteLogStream.WriteLine("SKIPPED: At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
                         End If
-                        WriteLogStream.Flush()
-                        blockCount = blockCount + 1
-                    Else
-                        WriteLogStream.WriteLine("SKIPPED: At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
-                    End If
 
-                End If
-                blockDescCount = blockDescCount - 1
+                    End If
+                    blockDescCount = blockDescCount - 1
+                End While
+                ReadStream.BaseStream.Seek(curBlockid, SeekOrigin.Begin)
             End While
-            ReadStream.BaseStream.Seek(curBlockid, SeekOrigin.Begin)
-        End While
-        ReadStream.Close()
-        ResDbFileStream.Close()
-        WriteStream.Close()
-        WriteLogStream.Close()
-        OutFileStream.Close()
+        Finally
+            ReadStream.Close()
+            ResDbFileStream.Close()
+            WriteStream.Close()
+            WriteLogStream.Close()
+            OutFileStream.Close()
+        End Try
         Export = blockCount
     End Function
 
@@ -162,49 +165,59 @@ Public Class RDBInterface
 
         ' Scan through and extract images by finding the length ("s3i") and assuming it goes for "i" bytes from an 0x10 offset
         ' Image should be listed as 0x250 - 0x0 - 0x250, followed by record type, record length, a NS DWORD, and finally the image in either .jpg or .png file
-        While ReadStream.BaseStream.Position < ReadStream.BaseStream.Length
-            tmpVal = ReadStream.ReadBytes(4)
-            Dim imgID As Integer = ReadStream.ReadInt32()
-            recLength = ReadStream.ReadInt32()
-            Dim curPos2 As Integer = ReadStream.BaseStream.Position
+        Try
+            While ReadStream.BaseStream.Position < ReadStream.BaseStream.Length
+                tmpVal = ReadStream.ReadBytes(4)
+                Dim imgID As Integer = ReadStream.ReadInt32()
+                recLength = ReadStream.ReadInt32()
+                Dim curPos2 As Integer = ReadStream.BaseStream.Position
 
-            tmpVal = ReadStream.ReadBytes(12)
-            tmpVal = ReadStream.ReadBytes(6)
-            Dim JPGheader As Integer = ReadStream.ReadInt32()
+                tmpVal = ReadStream.ReadBytes(12)
+                tmpVal = ReadStream.ReadBytes(6)
+                Dim JPGheader As Integer = ReadStream.ReadInt32()
 
-            ' Easy way to recognize if header is JPG
-            If JPGheader = &H4649464A Then
-                Dim WriteStream As BinaryWriter
-                Dim OutFileStream As FileStream
-                ' Backs up to 6 bytes before the "JFIF" tag, 24 bytes into the record. The PNG
-                ' branch uses the same start.
-                ReadStream.BaseStream.Seek(-10, SeekOrigin.Current)
-                ' No separator is added, so strOutputPath must end with one or it becomes a
-                ' file-name prefix.
-                OutFileStream = New FileStream(strOutputPath & imgID & ".jfif", FileMode.Create)
-                WriteStream = New BinaryWriter(OutFileStream)
-                ' A recLength below 12 gives a negative count and ReadBytes throws.
-                WriteStream.Write(ReadStream.ReadBytes(recLength - 12))
-                OutFileStream.Close()
-                WriteStream.Close()
-            Else
-                Dim WriteStream As BinaryWriter
-                Dim OutFileStream As FileStream
+                ' Easy way to recognize if header is JPG
+                If JPGheader = &H4649464A Then
+                    Dim WriteStream As BinaryWriter
+                    Dim OutFileStream As FileStream
+                    ' Backs up to 6 bytes before the "JFIF" tag, 24 bytes into the record. The PNG
+                    ' branch uses the same start.
+                    ReadStream.BaseStream.Seek(-10, SeekOrigin.Current)
+                    ' No separator is added, so strOutputPath must end with one or it becomes a
+                    ' file-name prefix.
+                    OutFileStream = New FileStream(strOutputPath & imgID & ".jfif", FileMode.Create)
+                    WriteStream = New BinaryWriter(OutFileStream)
+                    ' The image runs from 24 bytes in to the record's end, recLength - 12 bytes from its
+                    ' start. A recLength below 36 gives a negative count and ReadBytes throws.
+                    Try
+                        WriteStream.Write(ReadStream.ReadBytes(recLength - 36))
+                    Finally
+                        OutFileStream.Close()
+                        WriteStream.Close()
+                    End Try
+                Else
+                    Dim WriteStream As BinaryWriter
+                    Dim OutFileStream As FileStream
 
-                ReadStream.BaseStream.Seek(-10, SeekOrigin.Current)
-                OutFileStream = New FileStream(strOutputPath & imgID & ".png", FileMode.Create)
-                WriteStream = New BinaryWriter(OutFileStream)
+                    ReadStream.BaseStream.Seek(-10, SeekOrigin.Current)
+                    OutFileStream = New FileStream(strOutputPath & imgID & ".png", FileMode.Create)
+                    WriteStream = New BinaryWriter(OutFileStream)
 
-                WriteStream.Write(ReadStream.ReadBytes(recLength - 12))
-                OutFileStream.Close()
-                WriteStream.Close()
-            End If
-            ' The next record is taken to begin recLength - 24 bytes after curPos2, so recLength
-            ' 1000 and curPos2 12 give position 988.
-            ReadStream.BaseStream.Seek(curPos2 + (recLength - 24), SeekOrigin.Begin)
-        End While
-        FileStream.Close()
-        ReadStream.Close()
+                    Try
+                        WriteStream.Write(ReadStream.ReadBytes(recLength - 36))
+                    Finally
+                        OutFileStream.Close()
+                        WriteStream.Close()
+                    End Try
+                End If
+                ' The next record is taken to begin recLength - 24 bytes after curPos2, so recLength
+                ' 1000 and curPos2 12 give position 988.
+                ReadStream.BaseStream.Seek(curPos2 + (recLength - 24), SeekOrigin.Begin)
+            End While
+        Finally
+            FileStream.Close()
+            ReadStream.Close()
+        End Try
     End Sub
     Private Function ArrayMerge(Buffer1 As Byte(), Buffer2 As Byte()) As Byte()
         Dim CombineArray As Byte() = New Byte(((Buffer1.Length + Buffer2.Length) - 1)) {}

@@ -94,8 +94,8 @@ Public Class RDBInterfaceTests
     Public Sub SplitImages_WritesJfifAndPngByRecordId()
         Dim outDir = Path.Combine(root, "images") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(outDir)
-        ' Each record: 4 bytes, id, length L, 12 bytes, then the image from +24; the next record
-        ' starts L - 12 bytes after this one.
+        ' Each record: 4 bytes, id, length L, 12 bytes, then the image from +24 to the next record,
+        ' which starts L - 12 bytes after this one.
         Dim jpg = New Byte() {&HFF, &HD8, &HFF, &HE0, 0, &H10, &H4A, &H46, &H49, &H46, 0, 1, 2, 3}
         Dim png = New Byte() {&H89, &H50, &H4E, &H47, &HD, &HA, &H1A, &HA, 9, 9, 9, 9, 9, 9}
         Dim input = Path.Combine(root, "images.dat")
@@ -110,7 +110,7 @@ Public Class RDBInterfaceTests
         Dim rdb As New CTree.RDBInterface(root)
         rdb.SplitImages(input, outDir)
 
-        Assert.Equal(jpg, File.ReadAllBytes(outDir & "11.jfif").Take(jpg.Length).ToArray())
-        Assert.Equal(png, File.ReadAllBytes(outDir & "22.png").Take(png.Length).ToArray())
+        Assert.Equal(jpg, File.ReadAllBytes(outDir & "11.jfif"))
+        Assert.Equal(png, File.ReadAllBytes(outDir & "22.png"))
     End Sub
 End Class

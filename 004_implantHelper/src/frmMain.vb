@@ -7,8 +7,8 @@ Public Class frmMain
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
-        dbPath = CurDir()
-        ' The database is looked for in the current working directory, not the program's folder.
+        dbPath = AppDomain.CurrentDomain.BaseDirectory
+        ' The database is looked for in the program's folder, whatever the working directory.
         ' On failure End stops the process at once, before the form ever loads.
         If Not openConnection(dbPath) Then
             MsgBox("Unable to open database, check ihData.db is in same folder as this program", MsgBoxStyle.Critical, My.Application.Info.Title)
@@ -198,6 +198,7 @@ Public Class frmMain
 
         ppd.Document = Me.sePrintDocument
         ppd.ShowDialog()
+        ppd.Dispose()
         sePrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController
 
     End Sub
@@ -423,6 +424,8 @@ Public Class frmMain
             ' not the key, so it plays no part in the order.
             printLine(CType(d.Key, String).Substring(3) & " at least QL " & CType(d.Value, String), h2fnt, yPos, e)
         Next d
+        h1fnt.Dispose()
+        h2fnt.Dispose()
 
 
     End Sub

@@ -354,6 +354,7 @@ Partial Public Class ihControl1
         useHandler = False
         If sbf = "Shiny" Then
             If lblType.Text = "S" Then changeLabel()
+            If lblType.Text = "A" Then changeLabel()
             If cmbShiny.Items.Contains(n) Then
                 cmbShiny.SelectedIndex = cmbShiny.Items.IndexOf(n)
             Else
@@ -361,6 +362,7 @@ Partial Public Class ihControl1
             End If
         ElseIf sbf = "Bright" Then
             If lblType.Text = "S" Then changeLabel()
+            If lblType.Text = "A" Then changeLabel()
             If cmbBright.Items.Contains(n) Then
                 cmbBright.SelectedIndex = cmbBright.Items.IndexOf(n)
             Else
@@ -371,6 +373,7 @@ Partial Public Class ihControl1
             ' actually in the list.
             If cmbFaded.Items.Contains(n) Then
                 If lblType.Text = "S" Then changeLabel()
+                If lblType.Text = "A" Then changeLabel()
                 cmbFaded.SelectedIndex = cmbFaded.Items.IndexOf(n)
             Else
                 cmbFaded.SelectedIndex = 0
@@ -384,6 +387,7 @@ Partial Public Class ihControl1
                 changeLabel()
             End If
         Else ' symb/spirit
+            If lblType.Text = "A" Then changeLabel()
             If lblType.Text = "I" Then changeLabel()
             If cmbSymbSpirit.Items.Contains(n) Then
                 cmbSymbSpirit.SelectedIndex = cmbSymbSpirit.Items.IndexOf(n)
@@ -550,9 +554,9 @@ Partial Public Class ihControl1
         Dim i As Integer
         ' set QL when selection is made...
         If cmbSymbSpirit.SelectedIndex = 0 Then
-            ' Index 0 returns early: the tooltip is left as it was and the handler is not fired.
+            ' The placeholder has no bonuses, so the tooltip is cleared and the handler still runs.
             lblQL.Text = ""
-            Exit Sub
+            Me.ttHover.SetToolTip(Me.cmbSymbSpirit, Nothing)
         Else
             s = cmbSymbSpirit.Items(cmbSymbSpirit.SelectedIndex)
             ' The item text must contain "(QL" and end with one closing character. For example, "X

@@ -8,9 +8,9 @@ Public Class impArray
 
         ' this function uses your DPI settings to set proper size and location
         Dim dpix As Integer
-        With tp.Parent.CreateGraphics()
-            dpix = .DpiX()
-        End With
+        Using gr As Graphics = tp.Parent.CreateGraphics()
+            dpix = gr.DpiX()
+        End Using
         Const DPI96 As Integer = 96
         ' dimensions are calculated for 96 dpi and then rescaled if need be
         Const HTDF = 24

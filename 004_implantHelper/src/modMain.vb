@@ -449,11 +449,11 @@ Module modMain
 
     ''' <summary>
     ''' Expects at least two "key=value" lines, width first and then height, in the order
-    ''' saveWinSize writes them. The file is resolved against the current directory. If it is
-    ''' missing, the constructor throws.
+    ''' saveWinSize writes them. The file lies beside the database, in the program's folder. If it
+    ''' is missing, the constructor throws.
     ''' </summary>
     Public Sub loadWinSize()
-        Dim sr As New System.IO.StreamReader("ih_windows.ini"), line As String
+        Dim sr As New System.IO.StreamReader(dbPath & "\ih_windows.ini"), line As String
 
         line = sr.ReadLine()
         objFrmMain.Width = CInt(line.Split(CType("=", Char()))(1))
@@ -467,7 +467,7 @@ Module modMain
     Public Sub saveWinSize()
         ' Overwrites any existing file. The line order must stay width then height for
         ' loadWinSize.
-        Dim sw As New System.IO.StreamWriter("ih_windows.ini")
+        Dim sw As New System.IO.StreamWriter(dbPath & "\ih_windows.ini")
 
         sw.WriteLine("MainW=" & objFrmMain.Width)
         sw.WriteLine("MainH=" & objFrmMain.Height)

@@ -550,6 +550,7 @@ Module modXML
 
     Catch
       passChecks = False
+      If Not xmlR Is Nothing Then xmlR.Close()
       MsgBox("There was a problem loading the file <" & fname & ">", MsgBoxStyle.Exclamation, "IMatrix File Open Error")
     End Try
 
@@ -599,6 +600,7 @@ Public Class shopArray
 
     Dim gr As Graphics = tp.Parent.CreateGraphics           'get graphics object
     Dim dpix As Integer = CInt(gr.DpiX)                     'get dpi
+    gr.Dispose()
     ' Row height scales from 24 pixels at 96 DPI: 120 DPI gives 30 and 144 DPI gives 36. tp must
     ' already sit in a parent control or CreateGraphics fails.
     Dim chk As Double = CInt(24 * (dpix / 96))              'set control size

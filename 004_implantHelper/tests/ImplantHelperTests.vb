@@ -6,14 +6,15 @@ Public Class ImplantHelperFixture
 
     Public Sub New()
         Directory.CreateDirectory(Home)
-        Using c As New Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Home, "ihData.db"))
+        ' The database and window settings lie beside the program; the working directory is elsewhere.
+        File.Delete("ihData.db")
+        Using c As New Data.SQLite.SQLiteConnection("Data Source=ihData.db")
             c.Open()
             Using cmd = c.CreateCommand()
                 cmd.CommandText = File.ReadAllText("ihData.sql")
                 cmd.ExecuteNonQuery()
             End Using
         End Using
-        File.Copy("ih_windows.ini", Path.Combine(Home, "ih_windows.ini"))
         ChDir(Home)
         objFrmMain = New frmMain
         objFrmMain.Show()
@@ -105,6 +106,26 @@ Public Class ImplantHelperTests
         Assert.Equal(120, impA(0).QL)
         Assert.Equal("Pistol", impA(0).BrightCluster)
         Assert.Equal("Head Symbiant, Artillery Unit Alpha (QL150)", impA(1).SymbiantOrSpirit)
+    End Sub
+
+    <Fact>
+    Public Sub SetElement_TakesTheEyeSlotOfAnAlienEyeProfessionToTheTypeSet()
+        Const eyeSymbiant = "Eye Symbiant, Artillery Unit Alpha (QL150)"
+        impA(0).setElement("", eyeSymbiant)
+        impA(0).setElement("Shiny", "Agility")
+        Assert.Equal("I", impA(0).SorI)
+        Assert.Equal("Agility", impA(0).ShinyCluster)
+
+        impA(0).setElement("EOE", "")
+        impA(0).setElement("", eyeSymbiant)
+        Assert.Equal("S", impA(0).SorI)
+        Assert.Equal(eyeSymbiant, impA(0).SymbiantOrSpirit)
+        Assert.NotEmpty(Benefits())
+
+        ' Choosing the placeholder again drops the symbiant's bonuses and its tooltip.
+        impA(0).cmbSymbSpirit.SelectedIndex = 0
+        Assert.Empty(Benefits())
+        Assert.Equal("", impA(0).ttHover.GetToolTip(impA(0).cmbSymbSpirit))
     End Sub
 
     <Fact>
