@@ -439,8 +439,8 @@ Partial Module modMain
         ' parseEquip adds mods onto totals that start at zero.
         initAllSkillMods()
 
-        ' The dump path comes from the form; only the output and org file names are built from
-        ' basefile.
+        ' The dump path comes from the form; the output and org file names are built from
+        ' basefile, and the org files are looked for beside the dump.
         fn1 = objFrmMain.txtCharName.Text
         ' Each name swaps the fullsync_ prefix and the .bin extension. fullsync_X.bin becomes
         ' data_X.xml here and equipment_map_X.html on the next line.
@@ -450,9 +450,9 @@ Partial Module modMain
         fn5 = home_path & "\implant_layouts\" & basefile.Replace("fullsync_", "implant_layout_").Replace(".bin", ".ih")
         fn6 = home_path & "\org\" & basefile.Replace("fullsync_", "orginfo_").Replace(".bin", ".org")
         fn7 = home_path & "\chars\" & basefile.Replace("fullsync_", "character_").Replace(".bin", ".xml")
-        fn8 = home_path & "\binfiles\" & basefile.Replace("fullsync_", "char_info_").Replace(".bin", ".dat")
-        fn9 = home_path & "\binfiles\" & basefile.Replace("fullsync_", "org_contracts_").Replace(".bin", ".dat")
-        fn10 = home_path & "\binfiles\" & basefile.Replace("fullsync_", "org_city_").Replace(".bin", ".dat")
+        fn8 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "char_info_").Replace(".bin", ".dat")
+        fn9 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "org_contracts_").Replace(".bin", ".dat")
+        fn10 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "org_city_").Replace(".bin", ".dat")
 
         fn_debug = home_path & "\rawdata\" & basefile.Replace("fullsync_", "debug_").Replace(".bin", ".txt")
         fn_hex = home_path & "\rawdata\" & basefile.Replace("fullsync_", "hex_").Replace(".bin", ".txt")
@@ -478,40 +478,46 @@ Partial Module modMain
         ' its own section, in file order, or each later section starts at the wrong offset.
         fs = New FileStream(fn1, FileMode.Open, FileAccess.Read)
         br = New BinaryReader(fs)
-        ' Fixed 33-byte header before the equipment count; none of it is used.
-        br.ReadBytes(33)
+        Try
+            ' Fixed 33-byte header before the equipment count; none of it is used.
+            br.ReadBytes(33)
 
-        ' works
-        readEquipment(objDB, br, fn3)
+            ' works
+            readEquipment(objDB, br, fn3)
 
-        ' readStatBlocks sets profession, breed, level and ai_title, so it must stay ahead of
-        ' writeImplantHelperFile, readAndWritePerks and saveData. readEquipment above has already
-        ' filled equip for the implant file.
-        updateStatus("Read and Process Stats and Perks.")
+            ' readStatBlocks sets profession, breed, level and ai_title, so it must stay ahead of
+            ' writeImplantHelperFile, readAndWritePerks and saveData. readEquipment above has already
+            ' filled equip for the implant file.
+            updateStatus("Read and Process Stats and Perks.")
 
-        ' works
-        readNanosAndUnknownSections(br)
-        ' works
-        readStatBlocks(br)
+            ' works
+            readNanosAndUnknownSections(br)
+            ' works
+            readStatBlocks(br)
 
 
-        ' works
-        writeImplantHelperFile(fn5)
-        ' works
-        readUnknownSection(br)
-        ' works
-        readTeamBlock(br)
-        ' works
-        readUnknownSection2(br)
-        ' works
-        readTowersBlock(br)
-        'works
-        readAndWritePerks(br, fn4)
-        'works
-        saveData(fn2)
-
-        br.Close()
-        fs.Close()
+            ' works
+            writeImplantHelperFile(fn5)
+            ' works
+            readUnknownSection(br)
+            ' works
+            readTeamBlock(br)
+            ' works
+            readUnknownSection2(br)
+            ' works
+            readTowersBlock(br)
+            'works
+            readAndWritePerks(br, fn4)
+            'works
+            saveData(fn2)
+        Catch
+            ' A section that fails to read leaves no connection open behind it.
+            closeDB(objDB)
+            Throw
+        Finally
+            br.Close()
+            fs.Close()
+        End Try
 
 
         Dim i As Integer
@@ -1018,7 +1024,7 @@ Partial Module modMain
         n_u5 = readInt32(r2)
         writeDebug("#U5: " & n_u5)
         For i As Integer = 1 To n_u5
-            r2.ReadBytes(8)
+            u3 = r2.ReadBytes(8)
             writeDebug("U5(" & i & "): " & makeStringFromBytes(u3, 8))
         Next
 
@@ -1138,7 +1144,7 @@ Partial Module modMain
         n_u6 = read3F1Count(r2)
         writeDebug("#U6: " & n_u6)
         For i As Integer = 1 To n_u6
-            r2.ReadBytes(8)
+            u6 = r2.ReadBytes(8)
             writeDebug("U6(" & i & "): " & makeStringFromBytes(u6, 8))
         Next
 
@@ -1583,7 +1589,6 @@ Partial Module modMain
         Dim data1() As String
         Dim data2() As String
         Dim result As String = ""
-        Dim i As Integer
         Dim lo_ql As Integer
         Dim hi_ql As Integer
 
@@ -1594,14 +1599,14 @@ Partial Module modMain
         lo_ql = getQL(db_conn, lo_aoid)
         hi_ql = getQL(db_conn, hi_aoid)
 
-        mods = lo_mods.Split(",")
-        mods2 = hi_mods.Split(",")
+        mods = lo_mods.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+        mods2 = hi_mods.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
 
-        ' Low and high lists are paired by position. Both AOIDs must list the same stats in the
-        ' same order, and the high list must be at least as long.
-        For i = 0 To mods.Length - 1
-            data1 = mods(i).Split("=")
-            data2 = mods2(i).Split("=")
+        ' Low and high values are paired by stat id, in whatever order the rows came. A stat that
+        ' only one end lists counts as 0 at the other.
+        For Each id As String In mods.Concat(mods2).Select(Function(m) m.Split("=")(0)).Distinct()
+            data1 = If(mods.FirstOrDefault(Function(m) m.StartsWith(id & "=")), id & "=0").Split("=")
+            data2 = If(mods2.FirstOrDefault(Function(m) m.StartsWith(id & "=")), id & "=0").Split("=")
 
             result = result & "," & data1(0) & "=" & extrapolate(lo_ql, CInt(data1(1)), hi_ql, CInt(data2(1)), ql)
         Next
@@ -1730,6 +1735,8 @@ Partial Module modMain
             Else
                 i = -1
             End If
+            o.Close()
+            lowID.Dispose()
 
         Catch ex As Exception
             i = -2
@@ -1756,6 +1763,8 @@ Partial Module modMain
             Else
                 s = ""
             End If
+            o.Close()
+            command.Dispose()
         Catch ex As Exception
             s = ""
         End Try
@@ -1779,6 +1788,8 @@ Partial Module modMain
             Else
                 s = ""
             End If
+            o.Close()
+            command.Dispose()
         Catch ex As Exception
             s = ""
         End Try
@@ -1802,6 +1813,8 @@ Partial Module modMain
             Else
                 lowql = -1
             End If
+            o.Close()
+            command.Dispose()
         Catch ex As Exception
             lowql = -1
         End Try
@@ -1832,6 +1845,8 @@ Partial Module modMain
                 bright = o!bright_cluster
                 shiny = o!shiny_cluster
             End While
+            o.Close()
+            command.Dispose()
 
             s = faded & "|" & bright & "|" & shiny
         Catch ex As Exception
@@ -1885,6 +1900,8 @@ Partial Module modMain
                 ' when nothing matched or on error.
                 s = s & "," & i & "=" & val
             End While
+            o.Close()
+            command.Dispose()
 
             If s = "" Then
                 Return s
@@ -2091,6 +2108,7 @@ Partial Module modMain
             Next
 
             reader.ReadEndElement()
+            reader.Close()
         Catch ex As Exception
             ' Any read failure, including a file with fewer entries, ends the whole process
             ' through End.
@@ -2117,8 +2135,8 @@ Partial Module modMain
             If orgBenefitQLs(i) <> 0 Then
                 xwriter.WriteStartElement("ITEM")
                 xwriter.WriteAttributeString("QL", orgBenefitQLs(i))
-                ' Here, indexes below 6 use the short names.
-                If i < 6 Then
+                ' Indexes 0 to 6 use the short city names, as in writeCharacter.
+                If i <= 6 Then
                     xwriter.WriteAttributeString("NAME", orgCityAOS2Names(i))
                 Else
                     xwriter.WriteAttributeString("NAME", orgBenefitNames(i))
@@ -2196,7 +2214,8 @@ Partial Module modMain
         lineOut = ""
         Do
             ba = br.ReadBytes(1)
-            If (ba.Length = 0) Then
+            ' At the end a partial last line goes on to be written below; a full one already was.
+            If (ba.Length = 0) And (i Mod 32 = 0) Then
                 Exit Do
             End If
             ' Each line starts with the byte offset as 8 hex digits and holds 32 bytes, with a
@@ -2220,6 +2239,7 @@ Partial Module modMain
         Loop
 
         sw.Close()
+        br.Close()
     End Sub
 
 

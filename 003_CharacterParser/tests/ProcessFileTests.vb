@@ -48,7 +48,7 @@ Public Class ProcessFileTests
 
     ' Level 100 Adventurer (profession 6) of breed 1 wearing a pistol, a cluster implant in the
     ' head and a symbiant on the right hand, with two ranks of an SL perk, an AI and an LE perk.
-    Private Sub WriteDump(name As String, pistolQL As Integer)
+    Private Sub WriteDump(name As String, pistolQL As Integer, Optional folder As String = "binfiles")
         Dim d As New Dump
         d.Skip(33).Count(3)
         d.I(6).Skip(12).I(300001, 300002, pistolQL).Skip(4)
@@ -59,7 +59,7 @@ Public Class ProcessFileTests
         d.Count(11).I(16, 46, 17, 26, 18, 20, 19, 36, 20, 16, 21, 26, 112, 305, 4, 1, 54, 100, 60, 6, 169, 3)
         d.Count(0).Count(0).I(0).I(0).Count(0).Count(0)
         d.Count(6).I(210901, 0, 0, 0, 210902, 0, 0, 0, 210903, 0, 0, 5, 247748, 0, 0, 0, 260901, 0, 0, 0, 999999, 0, 0, 0)
-        d.Save(Path.Combine(home, "binfiles", name))
+        d.Save(Path.Combine(home, folder, name))
     End Sub
 
     ' processFile ends with a message box on the window's thread; this answers it.
@@ -69,8 +69,8 @@ Public Class ProcessFileTests
         Next
     End Sub
 
-    Private Function Convert(name As String) As XmlDocument
-        objFrmMain.txtCharName.Text = Path.Combine(home, "binfiles", name)
+    Private Function Convert(name As String, Optional folder As String = "binfiles") As XmlDocument
+        objFrmMain.txtCharName.Text = Path.Combine(home, folder, name)
         Using answer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
             AddHandler answer.Tick, AddressOf CloseMessageBoxes
             processFile(home, name)
@@ -140,7 +140,9 @@ Public Class ProcessFileTests
 
     <Fact>
     Public Sub ProcessFile_OrgContractsTakeOnlyContractsWithoutFlag40()
-        WriteDump("fullsync_Cy.bin", 100)
+        ' A dump picked from another folder, with its org file beside it.
+        Directory.CreateDirectory(Path.Combine(home, "elsewhere"))
+        WriteDump("fullsync_Cy.bin", 100, "elsewhere")
         Dim contracts As New Dump
         contracts.Skip(29).Bytes.WriteByte(0)
         contracts.Skip(16).Count(2)
@@ -148,12 +150,21 @@ Public Class ProcessFileTests
         contracts.Skip(10).I(500001, 1, 200).Skip(4)
         contracts.Skip(4).Bytes.Write({0, 0}, 0, 2)
         contracts.Skip(10).I(500011, 1, 120).Skip(4)
-        contracts.Save(Path.Combine(home, "binfiles", "org_contracts_Cy.dat"))
+        contracts.Save(Path.Combine(home, "elsewhere", "org_contracts_Cy.dat"))
 
-        Convert("fullsync_Cy.bin")
+        Convert("fullsync_Cy.bin", "elsewhere")
 
         Dim org As New XmlDocument
         org.Load(Path.Combine(home, "org", "orginfo_Cy.org"))
         Assert.Equal({"Grid House@120"}, org.SelectNodes("/ORGBENEFIT/ITEM").Cast(Of XmlElement)().Select(Function(e) e.GetAttribute("NAME") & "@" & e.GetAttribute("QL")).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ParseAndExtrapolate_PairsStatsByIdAndTakesAMissingEndAsZero()
+        ' The sample pistol's rows are QL 1 and QL 200; the item is worn at QL 100.
+        Dim db = openDB(home)
+        Assert.Equal("3=5,4=10", parseAndExtrapolate(db, 300001, 300002, "3=1,4=1", "4=20,3=10", 100))
+        Assert.Equal("7=10", parseAndExtrapolate(db, 300001, 300002, "", "7=20", 100))
+        closeDB(db)
     End Sub
 End Class
