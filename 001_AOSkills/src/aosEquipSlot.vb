@@ -281,10 +281,13 @@ Friend Class aosEquipSlot
             Catch ex As System.ArgumentException
                 img = New Bitmap(IO.Path.Combine(home_dir, "default.png"))
             End Try
+            ' The earlier icon is let go at once, with its handle and its lock on the file.
+            If pbSlot.Image IsNot Nothing Then pbSlot.Image.Dispose()
             SetImage(img)
             ' The icon comes from LO_AOID, but the displayed name comes from HI_AOID.
             fmPDoll.ttECForm.SetToolTip(PB, getName(Me.HI_AOID) & " @ QL " & Me.QL.ToString.Trim)
         ElseIf Not fmPDoll Is Nothing Then
+            If pbSlot.Image IsNot Nothing Then pbSlot.Image.Dispose()
             pbSlot.Image = Nothing
             fmPDoll.ttECForm.SetToolTip(PB, "")
         End If

@@ -149,6 +149,7 @@ Partial Public Class aosHPNPItem
         ' Same sum as Value, so keep the two in step. CInt throws if any box holds empty or
         ' non-numeric text.
         lblValue.Text = CStr(prvBaseValue + nudBuff.Value + CInt(nudImplant.Text) + CInt(nudOther.Text) + CInt(nudPerk.Text) + CInt(nudMisc.Text))
+        If prvUseHandler Then prvHandler.Invoke(Me, Nothing)
     End Sub
 
     ''' <summary>

@@ -105,8 +105,9 @@ Public Class aosImplantItem
                 prvMaxQL = value
             End If
 
-            ' The shown QL is lowered before Maximum so that lblQL follows it.
+            ' The QL is lowered before Maximum so that lblQL and the mods follow it.
             If nudQL.Value > prvMaxQL Then
+                prvQL = prvMaxQL
                 nudQL.Value = prvMaxQL
                 lblQL.Text = prvMaxQL
             End If
@@ -456,7 +457,7 @@ Public Class aosImplantItem
                     If prvOldType = "I" Then
                         fmMain.LoggingHandle.LogImplant(SlotName, prvOldShiny, prvOldBright, prvOldFaded, prvOldQL, _
                                                         "Empty", "Empty", "Empty", 0)
-                    ElseIf (prvOldType = "S") Or (prvOldType = "A") Then
+                    ElseIf (prvOldType = "S") Or (prvOldType = "A") Or (prvOldType = "C") Then
                         fmMain.LoggingHandle.LogEquipment(SlotName, prvOldName, prvOldQL, "Empty", 0)
                     End If
                     If (SorI = "I") Then
@@ -621,6 +622,7 @@ Public Class aosImplantItem
             End If
 
         End While
+        reader.Close()
 
         ' The selection is -1 after Clear, so these assignments raise each cluster's
         ' SelectedIndexChanged.
@@ -732,6 +734,7 @@ Public Class aosImplantItem
         Next
 
         init.Hide()
+        init.Dispose()
 
         If maybe_lock Then
             cmbSymbSpirit.SelectedItem = requipped_symb

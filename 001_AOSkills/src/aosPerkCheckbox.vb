@@ -91,14 +91,20 @@ Friend Class aosPerkCheckbox
             'check perk point availability
                 If prvCheckboxArray.ID = "SL" Then
                     If Not (GetNumberOfSLPerks(fmMain.NudLevelValue)) >= (myNumPerksInSet + prvPerkArray.NumSelectedPerks) Then
+                        ' Unchecked under the flag, so the handler does not run again to remove it.
+                        noRecalc = True
                         Me.chkControl.Checked = False
+                        noRecalc = False
                         prereqsMet = False
                         Call MsgBox("Insufficient Perk Points Available", MsgBoxStyle.OkOnly, "AOSkills")
                     End If
                 Else
                     If prvCheckboxArray.ID = "AI" Then
                         If Not (CInt(fmMain.NudAlienTitleValue)) >= (myNumPerksInSet + prvPerkArray.NumSelectedPerks) Then
+                            ' Unchecked under the flag, so the handler does not run again to remove it.
+                            noRecalc = True
                             Me.chkControl.Checked = False
+                            noRecalc = False
                             prereqsMet = False
                             MsgBox("Insufficient Alien Perk Points Available", MsgBoxStyle.OkOnly, "AOSkills")
                         End If

@@ -8,6 +8,9 @@ Public Class frmBenefits
     Dim curQL As Decimal
     Dim ShortName() As String = {"Small HQ", "Medium HQ", "Large HQ", "Grid House", "Landing Pad", "Swimming Pool", "Mining Operations"}
     Dim FullName() As String = {"Small Org HQ Management Benefit", "Medium Org HQ Management Benefit", "Large Org HQ Management Benefit", "Grid House Computer Literacy", "Landing Pad Vehicle Experience", "Swimming Pool Body Dev", "Mining Operations Nano Powerup"}
+    ' The modifiers ProcessAllBenefits applied last; the stat slots hold other bonuses too, so
+    ' UpdateMisc takes these off before it applies the benefits again.
+    Dim appliedMods(130) As Integer
     Public Sub New()
         InitializeComponent()
         PopulateBenefitArray()
@@ -22,6 +25,7 @@ Public Class frmBenefits
 
         ' prevent update of pb in frmMain until this form is completely processed
         noRecalc = True
+        prv_AdjustOrgBenefits(appliedMods, -1)
         ' reset all benefits to zero
         For i = 0 To 5
             ' Six attributes, matching modifier slots 69 to 74.
@@ -228,6 +232,7 @@ Public Class frmBenefits
             sType = sData("type").ToString
             ob = org_list.AddNew(iAOID, sbenefit_name, iQL, sType)
         End While
+        sData.Close()
 
         'Get QL ranges
         sData = getBenefitListQLs()
@@ -246,6 +251,7 @@ Public Class frmBenefits
             ' One list entry per row of the range query, labelled "type: name".
             lstAvailable.Items.Add(New clsOrgBenefitListItem(sType & ": " & sbenefit_name))
         End While
+        sData.Close()
 
     End Sub
     Public Sub SetBenefits(ByRef BenefitStringArray As ArrayList)
@@ -367,8 +373,10 @@ Public Class frmBenefits
         hpCA.Misc = 0
         npCA.Misc = 0
 
-        ' Bonuses are not reapplied here, so the bonus values stay zero until UpdateMisc runs.
+        ' Bonuses are not reapplied here, so the bonus values stay zero until UpdateMisc runs. The
+        ' stat slots are left as the caller set them.
         ClearAllocatedBenefits()
+        appliedMods = New Integer(130) {}
         noRecalc = bOldValueIsTrue
 
         recalcIP()
@@ -393,6 +401,7 @@ Public Class frmBenefits
         Next
 
         prv_AdjustOrgBenefits(tmpMods, 1)
+        appliedMods = tmpMods
 
     End Sub
     Sub getOrgBenefitModifiers(ByVal lo_aoid As Integer, ByVal hi_aoid As Integer, ByVal ql As Integer, ByRef tmpMods() As Integer)
@@ -444,7 +453,9 @@ Public Class frmBenefits
         Dim lst_empty_space As Integer
 
         ' Scale factor against 96 DPI. At 120 DPI it is 1.25, so the 3-pixel gap becomes 3.75.
-        Dim current_dpi As Double = CreateGraphics().DpiX / 96
+        Dim g As Graphics = CreateGraphics()
+        Dim current_dpi As Double = g.DpiX / 96
+        g.Dispose()
 
         'Get the width of QL zone contents
         ctl_benefit_width = flowBenefitsQL.Width

@@ -268,12 +268,20 @@ Public Class frmBuffs
                 tmpSelf = CInt(.Item("FPAble").ToString)
                 Dim tmpItem As clsBuff = buff_list.AddNew(tmpAOID, tmpName, tmpProf, tmpTarget, tmpSelf)
             End While
+            .Close()
         End With
 
     End Sub
 
     Public Sub SetBuffs(ByRef BuffStringArray As ArrayList)
-        ' Reset first so buffs already applied are not counted twice.
+        Dim mods() As Integer = New Integer(130) {}
+        ' Reset first so buffs already applied are not counted twice. Reset zeroes the skill,
+        ' attribute, health and nano parts; the stat parts of the buffs are taken off here.
+        For Each tmpBL As clsBuffListItem In lstSelected.Items
+            tmpBL.GetModifiers(mods)
+        Next
+        Array.Clear(mods, 0, 77)
+        prv_AdjustBuffs(mods, -1)
         Reset()
         For Each buff As String In BuffStringArray
             ProcessBuff(buff)
@@ -354,7 +362,9 @@ Public Class frmBuffs
 
     Private Sub frmBuffs_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' DpiX of 120 gives a factor of 1.25.
-        Dim scalingfactor As Double = Me.CreateGraphics().DpiX / 96.0F
+        Dim g As Graphics = Me.CreateGraphics()
+        Dim scalingfactor As Double = g.DpiX / 96.0F
+        g.Dispose()
         Dim totalWidth As Integer = Me.ClientSize.Width - Me.flpBuffControls.Width - Me.flpBuffMain.Margin.Left - Me.flpBuffMain.Margin.Right - Me.flpBuffAvail.Margin.Left - Me.flpBuffAvail.Margin.Right - Me.flpBuffControls.Margin.Right - 2 * flpBuffMain.Left
         Dim totalHeight As Integer = Me.ClientSize.Height - Me.flpBuffMain.Margin.Top - Me.flpBuffMain.Margin.Bottom - Me.cmdClose.Height - 2 * flpBuffMain.Top
 

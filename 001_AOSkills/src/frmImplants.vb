@@ -201,6 +201,7 @@ Public Class frmImplants
         If chkReqs.Checked Then
             prog.Hide()
         End If
+        prog.Dispose()
 
     End Sub
 

@@ -163,11 +163,11 @@ Partial Public Class frmMain
         ' is set.
         If fmMain Is Nothing Then Exit Sub
 
-        ' Only selected AI perks whose Level is above the current value are removed. Unselected
-        ' perks are left alone.
+        ' Only selected AI perks whose alien title requirement is above the current value are
+        ' removed. Unselected perks are left alone.
         For ctr = 0 To AIPerks.Count - 1
             If AIPerks(ctr).Selected = True Then
-                If AIPerks(ctr).Level > nudLevel.Value Then
+                If AIPerks(ctr).AITitle > nudAlienTitle.Value Then
                     RemPerk(AIPerks, ctr)
                 End If
             End If

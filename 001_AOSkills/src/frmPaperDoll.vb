@@ -263,6 +263,7 @@ Public Class frmPaperDoll
                 lstIcons.Items.Add(icon)
             End If
         Loop
+        rs.Close()
 
         ' Records which page and slot the list was built for, as "page|slot", for example "...|7"
         ' for slot 7.
@@ -454,6 +455,8 @@ Public Class frmPaperDoll
         Dim index As Integer
 
         index = lstItems.SelectedIndex
+        ' Clearing or rebuilding the list leaves no selection.
+        If index = -1 Then Exit Sub
 
         Dim staticLow As Integer = lstMinQL.Items(index)
         Dim staticHigh As Integer = FindLimit(fmPDoll.lstMinID.Items(index), fmPDoll.lstMaxID.Items(index), fmPDoll.lstMinQL.Items(index), fmPDoll.lstMaxQL.Items(index), chkReqs.Checked)

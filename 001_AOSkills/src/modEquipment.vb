@@ -387,6 +387,8 @@ Module modEquipment
 
         lo_mods = getStrModifiersByType(lo_aoid, 1, True)
         hi_mods = getStrModifiersByType(hi_aoid, 1, True)
+        ' An item without modifiers gives nothing to interpolate.
+        If lo_mods = "" Then Return ""
         lo_ql = modSQLite.getQL(lo_aoid)
         hi_ql = modSQLite.getQL(hi_aoid)
         lo_items = lo_mods.Split(","c)

@@ -259,6 +259,7 @@ Module modPerks
                 last_name = PerkName
             End If
         End While
+        rsPerks.Close()
         SetPerks()
 
     End Sub
@@ -441,8 +442,8 @@ Module modPerks
             Return Split("", "|")
         End If
         For i As Integer = 0 To perk_array.Count - 1
-            ' ^Prof   & ^breed      & Not already in the list
-            If (perk_array(i).MatchesProf(prof_id) = "Y") And (perk_array(i).MatchesBreed(breed_id) = "Y") AndAlso (InStr(perk_str, perk_array(i).Name) = 0) Then
+            ' ^Prof   & ^breed      & Not already in the list (as a whole name between the "|"s)
+            If (perk_array(i).MatchesProf(prof_id) = "Y") And (perk_array(i).MatchesBreed(breed_id) = "Y") AndAlso (InStr("|" & perk_str & "|", "|" & perk_array(i).Name & "|") = 0) Then
                 If Len(perk_str) = 0 Then
                     perk_str &= perk_array(i).Name
                 Else

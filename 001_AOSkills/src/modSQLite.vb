@@ -815,6 +815,7 @@ Module modSQLite
             MsgBox("An error occured during the inisialisation of the implant database", MsgBoxStyle.Critical, My.Application.Info.Title)
             End
         End If
+        db_reader_read.Close()
         Dim frmProgress = New aosInitProgress
         frmProgress.AOSInitMax = impl_count
         frmProgress.Show(modMain.fmMain)
@@ -856,11 +857,16 @@ Module modSQLite
             End If
             strArray = Split(impl_desc, vbLf)
             ' Fixed prefixes of 7, 8 and 9 characters are cut from the three lines. A description
-            ' with fewer than three lines, or with a line shorter than its prefix, throws here.
-            ' That is outside the Try below, so it aborts the whole build.
-            faded = strArray(0).Substring(7).Trim()
-            bright = strArray(1).Substring(8).Trim()
-            shiny = strArray(2).Substring(9).Trim()
+            ' with fewer than three lines, or with a line shorter than its prefix, is skipped like
+            ' a failed insert, so the transaction is still committed.
+            Try
+                faded = strArray(0).Substring(7).Trim()
+                bright = strArray(1).Substring(8).Trim()
+                shiny = strArray(2).Substring(9).Trim()
+            Catch ex As Exception
+                frmProgress.AOSInitStep()
+                Continue Do
+            End Try
 
             faded = objSkillDict.Find_AOInternalName_From_AOClusterName(faded)
             bright = objSkillDict.Find_AOInternalName_From_AOClusterName(bright)
@@ -888,6 +894,10 @@ Module modSQLite
                 ' The first non-zero id addresses that row. The SET then writes the current
                 ' implant's aoid into its own QL column.
                 id_list = Split(cluster_result, "#")
+                ' Cleared for each row: with no id to match or no QL column to write, the UPDATE
+                ' is left incomplete and fails, so the row is skipped below.
+                l_where = ""
+                l_set = ""
                 ' set which Impant QL...
                 If id_list(0) <> "0" Then
                     l_where = "aoid_ql001 = " & id_list(0)
@@ -920,6 +930,7 @@ Module modSQLite
             frmProgress.AOSInitStep()
             frmProgress.Refresh()
         Loop
+        db_reader.Close()
 
         db_cmd_hlp = db_conn.CreateCommand
         db_cmd_hlp.CommandText = "COMMIT TRANSACTION"
@@ -953,8 +964,10 @@ Module modSQLite
                           db_reader.Item("aoid_ql200").ToString & "#" & _
                           db_reader.Item("aoid_ql201").ToString & "#" & _
                           db_reader.Item("aoid_ql300").ToString
+                db_reader.Close()
                 Return list_id
             Loop
+            db_reader.Close()
 
             Return "NOMATCH"
         Catch ex As Exception
@@ -1217,6 +1230,7 @@ Module modSQLite
             frmProgress.AOSInitStep()
             frmProgress.Refresh()
         Loop
+        db_reader.Close()
         ' The index is dropped only after the reader has been read to the end.
         sql = "DROP INDEX tmpIEV1"
         res = ExecuteNonQuery(sql)
@@ -1231,6 +1245,7 @@ Module modSQLite
         db_command.CommandText = "COMMIT TRANSACTION"
         db_command.ExecuteNonQuery()
         frmProgress.Hide()
+        frmProgress.Dispose()
     End Sub
 
     Function getBuffListFromCache() As SQLiteDataReader

@@ -14,7 +14,13 @@ Public Class AOSkillsFixture
         Using c As New Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Home, "aoitems.db"))
             c.Open()
             Using cmd = c.CreateCommand()
-                cmd.CommandText = File.ReadAllText("aoitems.sql")
+                ' Beside the sample rows: a benefit and a buff that add Heal Delta, and an implant
+                ' with a QL the helper table has no column for.
+                Dim desc = "'This Head Implant: Stamina, Empty, Empty contains 3 augmentation(s).'||char(13)||char(10)||'Faded NanoCluster: Empty'||char(13)||char(10)||'Bright NanoCluster: Empty'||char(13)||char(10)||'Shining NanoCluster: Stamina'"
+                cmd.CommandText = File.ReadAllText("aoitems.sql") &
+                    "INSERT INTO tblItemEffects VALUES (500101,0,53,2,1,343,3),(500102,0,53,2,1,343,30),(400001,0,53,2,1,343,7);" &
+                    "INSERT INTO tblAO VALUES (299001,'Head Implant: Stamina, Empty, Empty',1,'Implant',1201,1,515,4," & desc & "),(299002,'Head Implant: Stamina, Empty, Empty',150,'Implant',1201,1,515,4," & desc & ");" &
+                    "INSERT INTO tblItemReqs VALUES (299001,0,6,124,11,0,0),(299002,0,6,124,700,0,0);"
                 cmd.ExecuteNonQuery()
             End Using
         End Using
@@ -154,25 +160,25 @@ Public Class AOSkillsTests
                 saveDataNew(character)
                 hasChanges = False
                 fmMain.fdOpen.FileName = character
-                Answer(fmMain.meOpen, "Open")
+                Answer(AddressOf fmMain.meOpen.PerformClick, "Open")
                 fmMain.fdOpenRawData.FileName = f
-                Answer(fmMain.meOpenRawData, "Open")
+                Answer(AddressOf fmMain.meOpenRawData.PerformClick, "Open")
             End Sub)
         Dim raw = File.ReadAllText(f), opened = File.ReadAllText(character)
-        Run(Sub() Answer(fmMain.meSave, "Cancel"))
+        Run(Sub() Answer(AddressOf fmMain.meSave.PerformClick, "Cancel"))
         Assert.Equal(raw, File.ReadAllText(f))
         Assert.Equal(opened, File.ReadAllText(character))
     End Sub
 
-    ' Clicks the menu item and presses the named button of the file dialog it opens.
-    Private Shared Sub Answer(item As Windows.Forms.MenuItem, button As String)
+    ' Clicks the menu item and presses the named button of the dialog it opens.
+    Private Shared Sub Answer(click As Action, button As String)
         Using timer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
             AddHandler timer.Tick, Sub()
                                        For Each c In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Except({fmMain}).SelectMany(Function(d) d.Controls.OfType(Of Windows.Forms.Button)()).ToList()
                                            If c.Text.Replace("&", "") = button Then c.PerformClick() : Return
                                        Next
                                    End Sub
-            item.PerformClick()
+            click()
         End Using
     End Sub
 
@@ -294,6 +300,10 @@ Public Class AOSkillsTests
         Dim start = If(File.Exists(log), New FileInfo(log).Length, 0)
         Run(Sub()
                 fmMain.meLoggingToggle.PerformClick()
+                ' At level 1 there is no perk point, so the perk is refused and nothing is logged.
+                fmMain.lstPerks.SelectedIndex = fmMain.lstPerks.FindString("Sample Gunslinger")
+                Answer(Sub() perkCA.Item(0).chkControl.Checked = True, "OK")
+                Assert.Equal(0, CountAllSelectedPerks(SLPerks))
                 fmMain.NudLevelValue = 50
                 fmMain.lstPerks.SelectedIndex = fmMain.lstPerks.FindString("Sample Gunslinger")
                 perkCA.Item(3).chkControl.Checked = True
@@ -310,6 +320,7 @@ Public Class AOSkillsTests
         Assert.Contains("CHANGED PERK Sample Gunslinger 1 from False to True", text)
         Assert.Contains("CHANGED PERK Sample Gunslinger 4 from False to True", text)
         Assert.DoesNotContain("aosPerkCheckbox", text)
+        Assert.DoesNotContain("from True to False", text)
         Assert.Contains("CHANGED SKILL", text)
     End Sub
 
@@ -331,5 +342,57 @@ Public Class AOSkillsTests
                 Assert.Equal(trickle, skillsCA(0).TrickleDown)
                 Assert.Equal(health, hpCA.Value)
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StatBonuses_OfBenefitsAndBuffsAreCountedOnce()
+        Run(Sub()
+                ' Heal Delta is the tenth of the other stats.
+                fmBene.SetBenefits(New ArrayList From {"Guardian Conductor of Will @ QL100"})
+                Dim healDelta = CInt(statDSP(9).StatValue)
+                fmMain.NudLevelValue = 20
+                fmMain.NudLevelValue = 30
+                Assert.True(healDelta > 0)
+                Assert.Equal(healDelta, CInt(statDSP(9).StatValue))
+
+                fmBuff.SetBuffs(New ArrayList From {"Sample Composite Attribute Boost"})
+                fmBuff.SetBuffs(New ArrayList From {"Sample Composite Attribute Boost"})
+                Assert.Equal(healDelta + 7, CInt(statDSP(9).StatValue))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Perks_AlienTitleDropsPerksAboveItAndNamesAreListedWhole()
+        Run(Sub()
+                fmMain.NudLevelValue = 100
+                fmMain.NudAlienTitleValue = 3
+                AddPerk(AIPerks, GetPerkIndex(AIPerks, "Alien Technology Expertise", 1))
+                AddPerk(AIPerks, GetPerkIndex(AIPerks, "Alien Technology Expertise", 2))
+                fmMain.NudAlienTitleValue = 1
+                Assert.Equal(1, CountSelectedPerks(AIPerks, "Alien Technology Expertise"))
+            End Sub)
+        Dim perks As New PerkArray
+        For Each name In {"Sample Gunslinger", "Sample Gun"}
+            Dim p = perks.AddNewPerk(1, name, 1)
+            p.Prof = "YYYYYYYYYYYYYY"
+            p.Breed = "YYYY"
+        Next
+        Assert.Equal({"Sample Gunslinger", "Sample Gun"}, GetPerksByProfAndBreed(perks, 0, 0))
+    End Sub
+
+    <Fact>
+    Public Sub Implants_LimitsFollowTheQLAndTheHelperTableKeepsEachRowsOwnIds()
+        Run(Sub()
+                impA(1).setElement("Shiny", "Sense")
+                impA(1).MaxQL = 300
+                impA(1).QL = 200
+                impA(1).MaxQL = 120
+                Assert.Equal(120, impA(1).QL)
+            End Sub)
+        Using c As New Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(home, "aoitems.db")), cmd = c.CreateCommand()
+            c.Open()
+            cmd.CommandText = "SELECT aoid_ql200 + aoid_ql201 + aoid_ql300 FROM tblImplantHelper WHERE aoid_ql001 = 299001"
+            Assert.Equal(0L, cmd.ExecuteScalar())
+        End Using
     End Sub
 End Class
