@@ -9,8 +9,9 @@ Public Class frmBenefits
     Dim ShortName() As String = {"Small HQ", "Medium HQ", "Large HQ", "Grid House", "Landing Pad", "Swimming Pool", "Mining Operations"}
     Dim FullName() As String = {"Small Org HQ Management Benefit", "Medium Org HQ Management Benefit", "Large Org HQ Management Benefit", "Grid House Computer Literacy", "Landing Pad Vehicle Experience", "Swimming Pool Body Dev", "Mining Operations Nano Powerup"}
     ' The modifiers ProcessAllBenefits applied last; the stat slots hold other bonuses too, so
-    ' UpdateMisc takes these off before it applies the benefits again.
-    Dim appliedMods(130) As Integer
+    ' UpdateMisc takes these off before it applies the benefits again. Whatever rewrites every
+    ' stat slot clears them, since the benefits are then no longer in those slots.
+    Friend appliedMods(130) As Integer
     Public Sub New()
         InitializeComponent()
         PopulateBenefitArray()
@@ -362,6 +363,7 @@ Public Class frmBenefits
         ' The earlier flag is restored instead of being set to False, so a caller that has already
         ' suppressed recalculation keeps it suppressed.
         noRecalc = True
+        prv_AdjustOrgBenefits(appliedMods, -1)
 
         Dim i As Integer
         For i = 0 To 5
@@ -373,8 +375,7 @@ Public Class frmBenefits
         hpCA.Misc = 0
         npCA.Misc = 0
 
-        ' Bonuses are not reapplied here, so the bonus values stay zero until UpdateMisc runs. The
-        ' stat slots are left as the caller set them.
+        ' Bonuses are not reapplied here, so the bonus values stay zero until UpdateMisc runs.
         ClearAllocatedBenefits()
         appliedMods = New Integer(130) {}
         noRecalc = bOldValueIsTrue

@@ -733,6 +733,7 @@ Public Class frmPaperDoll
             End If
 
         Next
+        fmBene.appliedMods = New Integer(130) {}
 
         txtFilter.Text = ""
 

@@ -798,6 +798,7 @@ Module modEquipment
                 statDSP(di).StatValue = combinedOtherStats(i)
             End If
         Next
+        fmBene.appliedMods = New Integer(130) {}
     End Sub
 
     ''' <summary>
@@ -898,6 +899,7 @@ Module modEquipment
                 statDSP(idx).StatValue = combinedOtherStats(i)
             End If
         Next
+        fmBene.appliedMods = New Integer(130) {}
 
     End Sub
 

@@ -354,6 +354,10 @@ Public Class AOSkillsTests
                 fmMain.NudLevelValue = 30
                 Assert.True(healDelta > 0)
                 Assert.Equal(healDelta, CInt(statDSP(9).StatValue))
+                ' Rebuilt from the equipment, the stats take the benefits back on the next update.
+                UpdateStats(0)
+                fmMain.NudLevelValue = 40
+                Assert.Equal(healDelta, CInt(statDSP(9).StatValue))
 
                 fmBuff.SetBuffs(New ArrayList From {"Sample Composite Attribute Boost"})
                 fmBuff.SetBuffs(New ArrayList From {"Sample Composite Attribute Boost"})
