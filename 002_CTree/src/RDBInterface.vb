@@ -1,10 +1,6 @@
 Imports System.Text
 Imports System.IO
 Imports System.Text.RegularExpressions
-
-Imports System.Reflection.Emit
-Imports System.Runtime
-Imports System.Runtime.InteropServices
 Imports System.Math
 
 Public Class RDBInterface
@@ -52,38 +48,36 @@ Public Class RDBInterface
         Dim OutFileTextStream As FileStream = New FileStream(strPath.Replace(".dat", ".txt"), FileMode.Create)
         Dim WriteLogStream As StreamWriter = New StreamWriter(OutFileTextStream)
 
-        Dim ResDbFileStream As FileStream = New FileStream(prvStrAOPath & System.IO.Path.DirectorySeparatorChar & "cd_image" & System.IO.Path.DirectorySeparatorChar & "data" & System.IO.Path.DirectorySeparatorChar & "db" & System.IO.Path.DirectorySeparatorChar & "ResourceDatabase.idx", FileMode.Open)
+        Dim ResDbFileStream As FileStream = New FileStream(prvStrAOPath & Path.DirectorySeparatorChar & "cd_image" & Path.DirectorySeparatorChar & "data" & Path.DirectorySeparatorChar & "db" & Path.DirectorySeparatorChar & "ResourceDatabase.idx", FileMode.Open)
         Dim ReadStream As BinaryReader = New BinaryReader(ResDbFileStream)                    ' Initialize reader Stream
 
         Dim blockCount As Integer = 0
-        Dim curBlockid As UInteger = 1
-        Dim idxDataSize As Integer = 0
-        Dim dataBlockOffset As Integer = 0
+        Dim nextBlockPos As UInteger = 1
+        Dim blockOffset As Integer = 0
+        Dim dataFileSize As Integer = 0
         Dim headerBlockSize As Integer = 0
         Dim blockDescCount As Integer = 0
         Dim curOffset As ULong = 0
         Dim curOffsetHigh As UInteger = 0
         Dim curOffsetLow As UInteger = 0
         Dim BlockFlags As Integer = 0
-        Dim translatedHeaderSize As Integer = 0
-        Dim readValue As Integer = 0
-        Dim BinaryData As Byte() = New Byte(34) {}
+        Dim recType As Integer = 0
+        Dim recLength As Integer = 0
+        Dim BinaryData As Byte()
 
         Try
             ReadStream.BaseStream.Seek(12, SeekOrigin.Begin)
-            idxDataSize = ReadStream.ReadInt32()
+            blockOffset = ReadStream.ReadInt32()
             ReadStream.BaseStream.Seek(184, SeekOrigin.Begin)
-            ' The value at 184 is passed to ReadDataFile as the per-file data size, and the value at
-            ' 12 as the header size of later data files.
-            dataBlockOffset = ReadStream.ReadInt32()
+            dataFileSize = ReadStream.ReadInt32()
             ReadStream.BaseStream.Seek(72, SeekOrigin.Begin)
             headerBlockSize = ReadStream.ReadInt32()
             ReadStream.BaseStream.Seek(headerBlockSize, SeekOrigin.Begin)
 
             ' Each block starts with the position of the next block. A zero position ends the walk
             ' after the current block's descriptors.
-            While curBlockid > 0
-                curBlockid = ReadStream.ReadUInt32()
+            While nextBlockPos > 0
+                nextBlockPos = ReadStream.ReadUInt32()
                 ReadStream.ReadInt32()
                 blockDescCount = ReadStream.ReadInt16()
 
@@ -99,40 +93,40 @@ Public Class RDBInterface
                     ' The 64-bit offset is stored high word first, so high 1 and low 16 give
                     ' 4294967312. The sum goes through Double, which stays exact below 2^53.
                     curOffset = CULng(curOffsetHigh * 4294967296.0 + curOffsetLow)
-                    translatedHeaderSize = SwapEndian(ReadStream.ReadInt32())
+                    recType = SwapEndian(ReadStream.ReadInt32())
 
                     BlockFlags = ReadStream.ReadInt32()
 
-                    If translatedHeaderSize = lngRecType Then
+                    If recType = lngRecType Then
                         ' Read the binary header data
-                        BinaryData = ReadDataFile(34, dataBlockOffset, idxDataSize, curOffset)
+                        BinaryData = ReadDataFile(34, dataFileSize, blockOffset, curOffset)
                         WriteLogStream.WriteLine(BitConverter.ToString(BinaryData))
                         ' Determine the record length = "s3i"
-                        readValue = BitConverter.ToInt32(BinaryData, 18)
+                        recLength = BitConverter.ToInt32(BinaryData, 18)
 
                         ' Dump the specified record species
-                        If readValue > 12 And readValue < 10012 And BinaryData(0) = 250 And BinaryData(1) = 250 Then
+                        If recLength > 12 And recLength < 10012 And BinaryData(0) = 250 And BinaryData(1) = 250 Then
                             ' This type is written from 10 bytes past the offset and 12 bytes shorter
                             ' than the stored length. Every other type is written from 22 bytes past
                             ' with the full length.
                             If lngRecType = 1010008 Then
-                                readValue = readValue - 12
-                                WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 10))
-                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                                recLength = recLength - 12
+                                WriteStream.Write(ReadDataFile(recLength, dataFileSize, blockOffset, curOffset + 10))
+                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 10) & " : " & CStr(recLength) & " bytes : record # " & CStr(blockCount + 1))
                             Else
-                                WriteStream.Write(ReadDataFile(readValue, dataBlockOffset, idxDataSize, curOffset + 22))
-                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 22) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                                WriteStream.Write(ReadDataFile(recLength, dataFileSize, blockOffset, curOffset + 22))
+                                WriteLogStream.WriteLine("At Offset " & CStr(curOffset + 22) & " : " & CStr(recLength) & " bytes : record # " & CStr(blockCount + 1))
                             End If
                             WriteLogStream.Flush()
                             blockCount = blockCount + 1
                         Else
-                            WriteLogStream.WriteLine("SKIPPED: At Offset " & CStr(curOffset + 10) & " : " & CStr(readValue) & " bytes : record # " & CStr(blockCount + 1))
+                            WriteLogStream.WriteLine("SKIPPED: At Offset " & CStr(curOffset + 10) & " : " & CStr(recLength) & " bytes : record # " & CStr(blockCount + 1))
                         End If
 
                     End If
                     blockDescCount = blockDescCount - 1
                 End While
-                ReadStream.BaseStream.Seek(curBlockid, SeekOrigin.Begin)
+                ReadStream.BaseStream.Seek(nextBlockPos, SeekOrigin.Begin)
             End While
         Finally
             ReadStream.Close()
@@ -159,7 +153,6 @@ Public Class RDBInterface
 
     Public Sub SplitImages(ByRef strInputFile As String, ByRef strOutputPath As String)
         Dim recLength As Integer
-        Dim tmpVal As Byte()
         Dim FileStream As FileStream = New FileStream(strInputFile, FileMode.Open)
         Dim ReadStream As BinaryReader = New BinaryReader(FileStream)                    ' Initialize reader Stream
 
@@ -167,13 +160,13 @@ Public Class RDBInterface
         ' Image should be listed as 0x250 - 0x0 - 0x250, followed by record type, record length, a NS DWORD, and finally the image in either .jpg or .png file
         Try
             While ReadStream.BaseStream.Position < ReadStream.BaseStream.Length
-                tmpVal = ReadStream.ReadBytes(4)
+                ReadStream.ReadBytes(4)
                 Dim imgID As Integer = ReadStream.ReadInt32()
                 recLength = ReadStream.ReadInt32()
-                Dim curPos2 As Integer = ReadStream.BaseStream.Position
+                Dim curPos As Integer = ReadStream.BaseStream.Position
 
-                tmpVal = ReadStream.ReadBytes(12)
-                tmpVal = ReadStream.ReadBytes(6)
+                ReadStream.ReadBytes(12)
+                ReadStream.ReadBytes(6)
                 Dim JPGheader As Integer = ReadStream.ReadInt32()
 
                 ' Easy way to recognize if header is JPG
@@ -210,9 +203,9 @@ Public Class RDBInterface
                         WriteStream.Close()
                     End Try
                 End If
-                ' The next record is taken to begin recLength - 24 bytes after curPos2, so recLength
-                ' 1000 and curPos2 12 give position 988.
-                ReadStream.BaseStream.Seek(curPos2 + (recLength - 24), SeekOrigin.Begin)
+                ' The next record is taken to begin recLength - 24 bytes after curPos, so recLength
+                ' 1000 and curPos 12 give position 988.
+                ReadStream.BaseStream.Seek(curPos + (recLength - 24), SeekOrigin.Begin)
             End While
         Finally
             FileStream.Close()
@@ -261,9 +254,9 @@ Public Class RDBInterface
         If bytesRead + Count > datFileMaxLength Then
             partCount = datFileMaxLength - bytesRead
             partBuff1 = prvDataFiles(curDatafile).Stream.ReadBytes(partCount)
-            prvDataFiles(Convert.ToInt32(curDatafile + 1)).Stream.BaseStream.Seek(BlockOffset, SeekOrigin.Begin)
+            prvDataFiles(curDatafile + 1).Stream.BaseStream.Seek(BlockOffset, SeekOrigin.Begin)
             currentBytes = Count - partCount
-            partBuff2 = prvDataFiles(Convert.ToInt32(curDatafile + 1)).Stream.ReadBytes(currentBytes)
+            partBuff2 = prvDataFiles(curDatafile + 1).Stream.ReadBytes(currentBytes)
             Return ArrayMerge(partBuff1, partBuff2)
         Else
             Return prvDataFiles(curDatafile).Stream.ReadBytes(Count)
