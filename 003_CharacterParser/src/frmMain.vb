@@ -10,7 +10,6 @@ Public Class frmMain
             ' CurDir stays valid.
             .RestoreDirectory = True
             .Filter = "bin files (*.bin)|*.bin"
-            .RestoreDirectory = True
         End With
         If ofdSelect.ShowDialog() = Windows.Forms.DialogResult.OK Then
             txtCharName.Text = ofdSelect.FileName

@@ -9,7 +9,7 @@ Partial Module modMain
     Const NUM_ABILITIES As Integer = 5
     Const NUM_BENEFITS As Integer = 57
     Const BASE_SKILL As Integer = 5
-    Const URL1 As String = "https://aoitems.com/item/"
+    Const ITEM_URL As String = "https://aoitems.com/item/"
     Const MAX_SLOTS As Integer = 31
     Const MAX_IMPS As Integer = 13
 
@@ -62,8 +62,8 @@ Partial Module modMain
 
     ' public stuff
     Public objFrmMain As frmMain
-    Public abilities(5) As Integer
-    Public skills(68) As Integer
+    Public abilities(NUM_ABILITIES) As Integer
+    Public skills(NUM_SKILLS) As Integer
     Public level As Integer
     Public ai_title As Integer
     Public breed As Integer
@@ -414,16 +414,16 @@ Partial Module modMain
     Public Sub processFile(ByVal home_path As String, ByVal basefile As String)
         Dim objDB As SQLiteConnection
 
-        Dim fn1 As String
-        Dim fn2 As String
-        Dim fn3 As String
-        Dim fn4 As String
-        Dim fn5 As String
-        Dim fn6 As String
-        Dim fn7 As String
-        Dim fn8 As String
-        Dim fn9 As String
-        Dim fn10 As String
+        Dim fn_dump As String
+        Dim fn_data As String
+        Dim fn_equip_map As String
+        Dim fn_perks As String
+        Dim fn_implant_layout As String
+        Dim fn_org_info As String
+        Dim fn_character As String
+        Dim fn_char_info As String
+        Dim fn_org_contracts As String
+        Dim fn_org_city As String
 
         updateStatus("Starting.")
 
@@ -441,33 +441,28 @@ Partial Module modMain
 
         ' The dump path comes from the form; the output and org file names are built from
         ' basefile, and the org files are looked for beside the dump.
-        fn1 = objFrmMain.txtCharName.Text
+        fn_dump = objFrmMain.txtCharName.Text
         ' Each name swaps the fullsync_ prefix and the .bin extension. fullsync_X.bin becomes
         ' data_X.xml here and equipment_map_X.html on the next line.
-        fn2 = home_path & "\rawdata\" & basefile.Replace("fullsync_", "data_").Replace(".bin", ".xml")
-        fn3 = home_path & "\rawdata\" & basefile.Replace("fullsync_", "equipment_map_").Replace(".bin", ".html")
-        fn4 = home_path & "\perks\" & basefile.Replace("fullsync_", "perks_").Replace(".bin", ".perk")
-        fn5 = home_path & "\implant_layouts\" & basefile.Replace("fullsync_", "implant_layout_").Replace(".bin", ".ih")
-        fn6 = home_path & "\org\" & basefile.Replace("fullsync_", "orginfo_").Replace(".bin", ".org")
-        fn7 = home_path & "\chars\" & basefile.Replace("fullsync_", "character_").Replace(".bin", ".xml")
-        fn8 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "char_info_").Replace(".bin", ".dat")
-        fn9 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "org_contracts_").Replace(".bin", ".dat")
-        fn10 = IO.Path.GetDirectoryName(fn1) & "\" & basefile.Replace("fullsync_", "org_city_").Replace(".bin", ".dat")
+        fn_data = home_path & "\rawdata\" & basefile.Replace("fullsync_", "data_").Replace(".bin", ".xml")
+        fn_equip_map = home_path & "\rawdata\" & basefile.Replace("fullsync_", "equipment_map_").Replace(".bin", ".html")
+        fn_perks = home_path & "\perks\" & basefile.Replace("fullsync_", "perks_").Replace(".bin", ".perk")
+        fn_implant_layout = home_path & "\implant_layouts\" & basefile.Replace("fullsync_", "implant_layout_").Replace(".bin", ".ih")
+        fn_org_info = home_path & "\org\" & basefile.Replace("fullsync_", "orginfo_").Replace(".bin", ".org")
+        fn_character = home_path & "\chars\" & basefile.Replace("fullsync_", "character_").Replace(".bin", ".xml")
+        fn_char_info = IO.Path.GetDirectoryName(fn_dump) & "\" & basefile.Replace("fullsync_", "char_info_").Replace(".bin", ".dat")
+        fn_org_contracts = IO.Path.GetDirectoryName(fn_dump) & "\" & basefile.Replace("fullsync_", "org_contracts_").Replace(".bin", ".dat")
+        fn_org_city = IO.Path.GetDirectoryName(fn_dump) & "\" & basefile.Replace("fullsync_", "org_city_").Replace(".bin", ".dat")
 
         fn_debug = home_path & "\rawdata\" & basefile.Replace("fullsync_", "debug_").Replace(".bin", ".txt")
         fn_hex = home_path & "\rawdata\" & basefile.Replace("fullsync_", "hex_").Replace(".bin", ".txt")
 
-        Dim s As String
-
-        s = "===================================================="
-        writeDebug(s)
-        s = "CharacterParser Debug File : " & Date.Now
-        writeDebug(s)
-        s = "===================================================="
-        writeDebug(s)
+        writeDebug("====================================================")
+        writeDebug("CharacterParser Debug File : " & Date.Now)
+        writeDebug("====================================================")
 
         If objFrmMain.chkDebug.Checked Then
-            writeHex(fn1)
+            writeHex(fn_dump)
         End If
 
 
@@ -476,40 +471,30 @@ Partial Module modMain
 
         ' The dump is read as one forward-only stream. Every read call below must consume exactly
         ' its own section, in file order, or each later section starts at the wrong offset.
-        fs = New FileStream(fn1, FileMode.Open, FileAccess.Read)
+        fs = New FileStream(fn_dump, FileMode.Open, FileAccess.Read)
         br = New BinaryReader(fs)
         Try
             ' Fixed 33-byte header before the equipment count; none of it is used.
             br.ReadBytes(33)
 
-            ' works
-            readEquipment(objDB, br, fn3)
+            readEquipment(objDB, br, fn_equip_map)
 
             ' readStatBlocks sets profession, breed, level and ai_title, so it must stay ahead of
             ' writeImplantHelperFile, readAndWritePerks and saveData. readEquipment above has already
             ' filled equip for the implant file.
             updateStatus("Read and Process Stats and Perks.")
 
-            ' works
             readNanosAndUnknownSections(br)
-            ' works
             readStatBlocks(br)
 
 
-            ' works
-            writeImplantHelperFile(fn5)
-            ' works
+            writeImplantHelperFile(fn_implant_layout)
             readUnknownSection(br)
-            ' works
             readTeamBlock(br)
-            ' works
             readUnknownSection2(br)
-            ' works
             readTowersBlock(br)
-            'works
-            readAndWritePerks(br, fn4)
-            'works
-            saveData(fn2)
+            readAndWritePerks(br, fn_perks)
+            saveData(fn_data)
         Catch
             ' A section that fails to read leaves no connection open behind it.
             closeDB(objDB)
@@ -521,12 +506,12 @@ Partial Module modMain
 
 
         Dim i As Integer
-        Dim append_s3_to_end As Boolean
-        append_s3_to_end = False
+        Dim write_org_info As Boolean
+        write_org_info = False
 
         ' init Org Benefits QLs to 0
         'start reading char_info.dat
-        For i = 0 To 56
+        For i = 0 To NUM_BENEFITS - 1
             ' Reset before the three optional org files so values from an earlier run never carry
             ' over. A QL of 0 means the benefit is left out of every output.
             orgBenefitQLs(i) = 0
@@ -536,7 +521,7 @@ Partial Module modMain
         ' still stops processing. Files are applied in this order; a later file overwrites a QL an
         ' earlier one set for the same benefit.
         Try
-            fs = New FileStream(fn8, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(fn_char_info, FileMode.Open, FileAccess.Read)
             br = New BinaryReader(fs)
 
             updateStatus("Read Personal Tower Info")
@@ -547,13 +532,13 @@ Partial Module modMain
 
             ' Set only after a file was fully read, so the org file is written when at least one
             ' of the three sources exists.
-            append_s3_to_end = True
+            write_org_info = True
         Catch ex As FileNotFoundException
             ' did not read file so no need to close:  skip
         End Try
 
         Try
-            fs = New FileStream(fn9, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(fn_org_contracts, FileMode.Open, FileAccess.Read)
             br = New BinaryReader(fs)
 
             updateStatus("Read Org Contracts Info")
@@ -562,13 +547,13 @@ Partial Module modMain
             br.Close()
             fs.Close()
 
-            append_s3_to_end = True
+            write_org_info = True
         Catch ex As FileNotFoundException
             ' did not read file so no need to close:  skip
         End Try
 
         Try
-            fs = New FileStream(fn10, FileMode.Open, FileAccess.Read)
+            fs = New FileStream(fn_org_city, FileMode.Open, FileAccess.Read)
             br = New BinaryReader(fs)
 
             updateStatus("Read Org City Info")
@@ -577,21 +562,21 @@ Partial Module modMain
             br.Close()
             fs.Close()
 
-            append_s3_to_end = True
+            write_org_info = True
         Catch ex As FileNotFoundException
             ' did not read file so no need to close:  skip
         End Try
 
         'End reading char_info.dat
-        If append_s3_to_end Then
-            saveData_OrgInfo(fn6)
+        If write_org_info Then
+            saveData_OrgInfo(fn_org_info)
         End If
 
 
         updateStatus("Write Character File.")
         ' Runs last because it needs perk_list, the equipment and implant lists and the org
         ' benefit QLs gathered above.
-        writeCharacter(fn7, objDB)
+        writeCharacter(fn_character, objDB)
 
         closeDB(objDB)
         updateStatus("Ready.")
@@ -600,22 +585,18 @@ Partial Module modMain
 
     End Sub
 
-    Public Sub writeCharacter(ByVal fn7 As String, ByRef db_conn As SQLiteConnection)
-        Dim classBits() As Char
-        Dim ignoredNames() As String
+    Public Sub writeCharacter(ByVal fn_character As String, ByRef db_conn As SQLiteConnection)
         Dim i As Integer
         Dim implantType As String
         Dim qlCluster As String
         Dim clusterNames() As String
 
         Dim x As String
-        Dim nl As String = vbCrLf
 
-        classBits = nl.ToCharArray
         clusterNames = New String(3) {}
         Dim xwriter As XmlTextWriter
 
-        xwriter = New XmlTextWriter(fn7, System.Text.Encoding.UTF8)
+        xwriter = New XmlTextWriter(fn_character, System.Text.Encoding.UTF8)
         xwriter.Indentation = 4
         xwriter.Formatting = Formatting.Indented
 
@@ -631,7 +612,7 @@ Partial Module modMain
         xwriter.WriteElementString("PROF", professionMap(profession - 1) - 1)
         xwriter.WriteElementString("BREED", breed - 1)
 
-        For i = 0 To 5
+        For i = 0 To NUM_ABILITIES
             xwriter.WriteStartElement("ATTR")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", attrNames(i))
@@ -646,8 +627,8 @@ Partial Module modMain
             xwriter.WriteStartElement("SKILL")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", skillNames(i))
-            ' Skills are written relative to the base value 5 (BASE_SKILL).
-            xwriter.WriteElementString("IP", skills(i) - 5)
+            ' Skills are written relative to BASE_SKILL.
+            xwriter.WriteElementString("IP", skills(i) - BASE_SKILL)
 
             xwriter.WriteEndElement()
         Next
@@ -778,9 +759,9 @@ Partial Module modMain
 
     End Sub
 
-    Public Sub readEquipment(ByRef db_conn As SQLiteConnection, ByRef r2 As BinaryReader, ByVal fn3 As String)
+    Public Sub readEquipment(ByRef db_conn As SQLiteConnection, ByRef r2 As BinaryReader, ByVal fn_equip_map As String)
         Dim lowid, highid, ql, slot As Integer
-        Dim ignored As Integer
+        Dim link_aoid As Integer
         Dim new_name As String
         Dim ln As String
         Dim file_title As String
@@ -816,9 +797,9 @@ Partial Module modMain
             ln = getName(db_conn, lowid)
             new_name = remapName(ln, slot)
             If new_name <> "" Then
-                ignored = getLowAOID(db_conn, new_name, ql)
+                link_aoid = getLowAOID(db_conn, new_name, ql)
             Else
-                ignored = lowid
+                link_aoid = lowid
             End If
 
 
@@ -826,8 +807,8 @@ Partial Module modMain
             ' Only slots 1 to 31 go into the page, and mapURL marks slots 6 and 8 as SKIP.
             If ((slot > 0) And (slot < 32)) Then
                 If mapURL(slot) <> "SKIP" Then
-                    item_name = item_name & "<a href=""" & URL1 & ignored & "/" & ql & "/"">"
-                    item_name = item_name & mapURL(slot) & " : " & new_name & " (AOID: " & ignored & ") @ QL: " & ql
+                    item_name = item_name & "<a href=""" & ITEM_URL & link_aoid & "/" & ql & "/"">"
+                    item_name = item_name & mapURL(slot) & " : " & new_name & " (AOID: " & link_aoid & ") @ QL: " & ql
                     item_name = item_name & "</a><br>" & vbCrLf
                 End If
             End If
@@ -849,9 +830,9 @@ Partial Module modMain
 
         Next
 
-        sw = New StreamWriter(fn3)
+        sw = New StreamWriter(fn_equip_map)
         ' Takes the text between map_ and .html, so equipment_map_X.html gets the title X.
-        file_title = extractBetween(fn3, "map_", ".html")
+        file_title = extractBetween(fn_equip_map, "map_", ".html")
         sw.Write("<!DOCTYPE html PUBLIC ""-//W3C//DTD HTML 4.01//EN"" ""http://www.w3.org/TR/html4/strict.dtd"">" & vbCrLf)
         sw.Write("<html>" & vbCrLf)
         sw.Write("<head><title>" & file_title & "</title></head>" & vbCrLf)
@@ -928,8 +909,8 @@ Partial Module modMain
         Dim statID2 As Integer
         Dim abilityIndex As Integer
         Dim statID1 As Integer
-        Dim statIndex1 As Integer
-        Dim statIndex2 As Integer
+        Dim statValue1 As Integer
+        Dim statValue2 As Integer
         Dim s As Integer
         Dim u1(2) As Byte
         Dim u2(3) As Byte
@@ -943,16 +924,16 @@ Partial Module modMain
         For i As Integer = 1 To num_items
             ' Each entry is two int32 values, a stat id and a value.
             statID1 = readInt32(r2)
-            statIndex1 = readInt32(r2)
+            statValue1 = readInt32(r2)
             ' 168 = HP Nano 
             If (statID1 = 168) Then
                 ' Only stat 168 is taken from this block, into skills(skillMap(68)). It is set
                 ' unconditionally here, so the same stat in the next block, which only fills
                 ' entries still -1, cannot replace it.
-                skills(skillMap(NUM_SKILLS)) = statIndex1
-                writeDebug("SB1:S(" + CStr(skillMap(NUM_SKILLS)) & ") = " + CStr(statIndex1))
+                skills(skillMap(NUM_SKILLS)) = statValue1
+                writeDebug("SB1:S(" + CStr(skillMap(NUM_SKILLS)) & ") = " + CStr(statValue1))
             Else
-                writeDebug("SB1(" + CStr(statID1) & ") = " & CStr(statIndex1))
+                writeDebug("SB1(" + CStr(statID1) & ") = " & CStr(statValue1))
             End If
         Next
 
@@ -962,34 +943,34 @@ Partial Module modMain
         ' 2nd pattern :   { 01 of 02 } <4_byte_key> <4byte_value> ... player values
         For i As Integer = 1 To num_items
             statID2 = readInt32(r2)
-            statIndex2 = readInt32(r2)
+            statValue2 = readInt32(r2)
 
             ' Within this block the first value read for a stat wins. Each target is filled only
             ' while it still holds the -1 set by initAllSkillMods.
             If ((statID2 >= 16) And (statID2 <= 21)) Then
                 abilityIndex = statID2 - 16
-                abilities(abilityIndex) = IIf(abilities(abilityIndex) = -1, statIndex2, abilities(abilityIndex))
-                writeDebug("SB2:A(" + CStr(abilityIndex) & ") = " + CStr(statIndex2))
+                abilities(abilityIndex) = IIf(abilities(abilityIndex) = -1, statValue2, abilities(abilityIndex))
+                writeDebug("SB2:A(" + CStr(abilityIndex) & ") = " + CStr(statValue2))
             ElseIf ((statID2 >= 100) And (statID2 <= 168)) Then
                 ' Stat ids 100 to 168 index skillMap by offset. Id 101 gives skillMap(1) = 16,
                 ' "Mult. Melee".
                 s = skillMap(statID2 - 100)
-                skills(s) = IIf(skills(s) = -1, statIndex2, skills(s))
-                writeDebug("SB2:S(" + CStr(s) & ") = " + CStr(statIndex2))
+                skills(s) = IIf(skills(s) = -1, statValue2, skills(s))
+                writeDebug("SB2:S(" + CStr(s) & ") = " + CStr(statValue2))
             ElseIf (statID2 = 4) Then
-                breed = IIf(breed = -1, statIndex2, breed)
-                writeDebug("SB2:B(n/a) = " + CStr(statIndex2))
+                breed = IIf(breed = -1, statValue2, breed)
+                writeDebug("SB2:B(n/a) = " + CStr(statValue2))
             ElseIf (statID2 = 54) Then
-                level = IIf(level = -1, statIndex2, level)
-                writeDebug("SB2:L(n/a) = " + CStr(statIndex2))
+                level = IIf(level = -1, statValue2, level)
+                writeDebug("SB2:L(n/a) = " + CStr(statValue2))
             ElseIf (statID2 = 60) Then
-                profession = IIf(profession = -1, statIndex2, profession)
-                writeDebug("SB2:P(n/a) = " + CStr(statIndex2))
+                profession = IIf(profession = -1, statValue2, profession)
+                writeDebug("SB2:P(n/a) = " + CStr(statValue2))
             ElseIf (statID2 = 169) Then
-                ai_title = IIf(ai_title = -1, statIndex2, ai_title)
-                writeDebug("SB2:T(n/a) = " + CStr(statIndex2))
+                ai_title = IIf(ai_title = -1, statValue2, ai_title)
+                writeDebug("SB2:T(n/a) = " + CStr(statValue2))
             Else
-                writeDebug("SB2(" & statID2 & ") = " & CStr(statIndex2))
+                writeDebug("SB2(" & statID2 & ") = " & CStr(statValue2))
             End If
         Next
 
@@ -1030,7 +1011,7 @@ Partial Module modMain
 
     End Sub
 
-    Public Sub writeImplantHelperFile(ByVal fn5 As String)
+    Public Sub writeImplantHelperFile(ByVal fn_implant_layout As String)
         Dim fs As FileStream
         Dim xwriter As StreamWriter
         Dim i As Integer
@@ -1038,7 +1019,7 @@ Partial Module modMain
 
         writeDebug("start: writeImplantHelperFile")
         ' 1st attempt at creating implant helper files
-        fs = New FileStream(fn5, FileMode.Create, FileAccess.Write, FileShare.None)
+        fs = New FileStream(fn_implant_layout, FileMode.Create, FileAccess.Write, FileShare.None)
         xwriter = New StreamWriter(fs, System.Text.Encoding.UTF8)
 
         xwriter.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" standalone=""yes""?>")
@@ -1048,13 +1029,13 @@ Partial Module modMain
         xwriter.WriteLine("    <PROF>" & professionMap(profession - 1) & "</PROF>")
 
         ' Each entry is either parseEquip output or the empty QL 1 placeholder.
-        For i = 1 To 13
+        For i = 1 To MAX_IMPS
             xwriter.Write(equip(i))
         Next
 
         xwriter.WriteLine("    <SHOPPING>")
         ' One status line per implant slot, 13 in all.
-        For j = 1 To 13
+        For j = 1 To MAX_IMPS
             xwriter.WriteLine("        <STATUS>NNN</STATUS>")
         Next
         xwriter.WriteLine("    </SHOPPING>")
@@ -1076,12 +1057,10 @@ Partial Module modMain
         Dim u4_6 As Byte
         Dim u4_7 As Int16
         Dim u4_8 As Int16
-        Dim ln As String
 
         teamFlags = readInt32(r2)
 
-        ln = "teamFlags: " & teamFlags
-        writeDebug(ln)
+        writeDebug("teamFlags: " & teamFlags)
         ' teamFlags 1 means one team list and above 1 means six group lists. Zero or a negative
         ' value reads nothing more for this block.
         If teamFlags = 1 Then
@@ -1091,8 +1070,7 @@ Partial Module modMain
             u4_1 = readInt32(r2)
             u4_2 = readInt32(r2)
             n_teammate_name = read3F1Count(r2)
-            ln = "#TEAM: " & n_teammate_name
-            writeDebug(ln)
+            writeDebug("#TEAM: " & n_teammate_name)
             ' Member records vary in length: two int32, an int16 name length, that many name
             ' bytes, an int32, a byte and two int16. Fields are read only to advance the stream.
             For i As Integer = 1 To n_teammate_name
@@ -1119,8 +1097,7 @@ Partial Module modMain
             For j As Integer = 1 To 6
                 ' NUMBER TOTAL PLAYERS IN RAID 02 00 00 00 = 2 players
                 n_teammate_name = read3F1Count(r2)
-                ln = "#RAID[" & j & "]: " & n_teammate_name
-                writeDebug(ln)
+                writeDebug("#RAID[" & j & "]: " & n_teammate_name)
                 For i As Integer = 1 To n_teammate_name
                     u4_1 = readInt32(r2)
                     u4_2 = readInt32(r2)
@@ -1173,7 +1150,7 @@ Partial Module modMain
     Public Sub readCharInfo(ByRef db_conn As SQLiteConnection, ByRef r2 As BinaryReader)
         Dim num_LCA As Integer
         Dim num_TOWER As Integer
-        Dim u2_0 As Byte
+        Dim flags As Byte
         Dim name_length As Int16
         Dim u2_4 As Byte
         Dim u2_5 As Byte
@@ -1188,12 +1165,12 @@ Partial Module modMain
         ' Skips the 29-byte packet header. The next byte is a bit set that decides which optional
         ' fields follow.
         r2.ReadBytes(29)
-        u2_0 = r2.ReadByte
+        flags = r2.ReadByte
 
-        writeDebug("flags: " & CStr(u2_0))
+        writeDebug("flags: " & CStr(flags))
 
-        ' Org name? (if u2_0 & 0x40)
-        If (u2_0 And &H40) = &H40 Then
+        ' Org name? (if flags & 0x40)
+        If (flags And &H40) = &H40 Then
             ' Bit 0x40 adds one byte. Without it u2_4 counts as 0.
             u2_4 = r2.ReadByte
         Else
@@ -1232,14 +1209,14 @@ Partial Module modMain
 
         ' Bit 0x01 gates the org rank string and everything after it. Bit 0x04 is looked at only
         ' when 0x01 is set.
-        If (u2_0 And &H1) = &H1 Then
+        If (flags And &H1) = &H1 Then
             ' +2 byte title length + string - org rank
             name_length = readInt16(r2)
             writeDebug("org rank length: " + CStr(name_length))
             r2.ReadBytes(name_length)
 
             ' do we have lca and towers?
-            If (u2_0 And &H4) = &H4 Then
+            If (flags And &H4) = &H4 Then
                 num_LCA = read3F1Count(r2)
                 writeDebug("#LCA " & CStr(num_LCA))
                 For i As Integer = 1 To num_LCA
@@ -1283,18 +1260,18 @@ Partial Module modMain
 
     Public Sub readOrgContracts(ByRef db_conn As SQLiteConnection, ByRef r2 As BinaryReader)
         Dim num_contracts As Integer
-        Dim u2_0 As Byte
-        Dim u2_1 As Int16
-        Dim u2_3_aoid As Integer
-        Dim u2_3_idemtity As Integer
-        Dim u2_3_ql As Integer
+        Dim holder_flag As Byte
+        Dim contract_flags As Int16
+        Dim contract_aoid As Integer
+        Dim contract_identity As Integer
+        Dim contract_ql As Integer
         Dim tower_name As String
         Dim benefit_index As Integer
 
         r2.ReadBytes(29)
-        u2_0 = r2.ReadByte
+        holder_flag = r2.ReadByte
         'contract holder (char) flag.
-        If u2_0 = 2 Then
+        If holder_flag = 2 Then
             ' A flag byte of 2 stops this file here. Benefits already set from char_info stay, and
             ' processFile still closes the file.
             MsgBox("Bad Org Contract Packet, skipping...", MsgBoxStyle.OkOnly, "CharacterParser")
@@ -1311,18 +1288,18 @@ Partial Module modMain
             ' Contract records are 32 bytes: 4 unused, int16 flags, 10 unused, AOID, identity, QL
             ' and 4 unused.
             r2.ReadBytes(4)
-            u2_1 = readInt16(r2)
+            contract_flags = readInt16(r2)
             r2.ReadBytes(10)
-            u2_3_aoid = readInt32(r2)
-            u2_3_idemtity = readInt32(r2)
-            u2_3_ql = readInt32(r2)
+            contract_aoid = readInt32(r2)
+            contract_identity = readInt32(r2)
+            contract_ql = readInt32(r2)
             r2.ReadBytes(4)
 
-            tower_name = getName(db_conn, u2_3_aoid)
+            tower_name = getName(db_conn, contract_aoid)
             benefit_index = lookupName(tower_name)
-            If benefit_index <> -1 And (u2_1 And &H40) = 0 Then
+            If benefit_index <> -1 And (contract_flags And &H40) = 0 Then
                 ' We only do the tower cities from the org contracts, the rest of them come from the tower or city info.
-                orgBenefitQLs(benefit_index) = u2_3_ql
+                orgBenefitQLs(benefit_index) = contract_ql
             End If
         Next
 
@@ -1375,15 +1352,14 @@ Partial Module modMain
         Return -1
     End Function
 
-    Public Sub readAndWritePerks(ByRef r2 As BinaryReader, ByVal fn4 As String)
+    Public Sub readAndWritePerks(ByRef r2 As BinaryReader, ByVal fn_perks As String)
         Dim ID As Integer
         Dim value As Integer
         Dim xwriter As XmlTextWriter
         Dim num_items As Integer
-        Dim ln As String
         Dim pmi As Integer
 
-        xwriter = New XmlTextWriter(fn4, System.Text.Encoding.UTF8)
+        xwriter = New XmlTextWriter(fn_perks, System.Text.Encoding.UTF8)
         xwriter.Indentation = 4
         xwriter.Formatting = Formatting.Indented
 
@@ -1403,8 +1379,7 @@ Partial Module modMain
         num_items = read3F1Count(r2)
         num_perks = 0
 
-        ln = "#PERKS: " & num_items
-        writeDebug(ln)
+        writeDebug("#PERKS: " & num_items)
 
         For i As Integer = 1 To num_items
             ' Perk records are 16 bytes: id, two unused int32 and value.
@@ -1412,8 +1387,7 @@ Partial Module modMain
             readInt32(r2)
             readInt32(r2)
             value = readInt32(r2)
-            ln = "PERK [" + CStr(ID) + "] = " & CStr(value)
-            writeDebug(ln)
+            writeDebug("PERK [" + CStr(ID) + "] = " & CStr(value))
             ' Only entries whose value is 0 are mapped; all others are only logged.
             If value = 0 Then
                 pmi = GetPerkIndex(ID)
@@ -1505,7 +1479,7 @@ Partial Module modMain
     End Function
 
     Public Sub parseEquip(ByRef db_conn As SQLiteConnection, ByVal slot As Integer, ByVal l_aoid As Integer, ByVal h_aoid As Integer, ByVal ql As Integer)
-        Dim smf As String
+        Dim hi_mods As String
         Dim image As String
         Dim faded As String
         Dim bright As String
@@ -1520,8 +1494,8 @@ Partial Module modMain
             final_mods = getModifiers(db_conn, l_aoid)
         Else
             final_mods = getModifiers(db_conn, l_aoid)
-            smf = getModifiers(db_conn, h_aoid)
-            final_mods = parseAndExtrapolate(db_conn, l_aoid, h_aoid, final_mods, smf, ql)
+            hi_mods = getModifiers(db_conn, h_aoid)
+            final_mods = parseAndExtrapolate(db_conn, l_aoid, h_aoid, final_mods, hi_mods, ql)
         End If
 
         ' Slots up to 31 add to the equipment totals and slots 33 to 45 to the implant totals.
@@ -1637,12 +1611,6 @@ Partial Module modMain
     Public Sub saveData(ByVal filename As String)
         Dim xwriter As XmlTextWriter
         Dim i As Integer
-        Dim classBits() As Char
-        Dim withDefNames() As String
-        Dim nl As String = vbCrLf
-
-
-        classBits = nl.ToCharArray
 
         'writing out the contents of chars.xml
         xwriter = New XmlTextWriter(filename, System.Text.Encoding.UTF8)
@@ -1657,7 +1625,7 @@ Partial Module modMain
         xwriter.WriteElementString("BREED", breed - 1)
 
         'output the attributes
-        For i = 0 To 5
+        For i = 0 To NUM_ABILITIES
             xwriter.WriteStartElement("ATTR")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", attrNames(i))
@@ -1666,7 +1634,7 @@ Partial Module modMain
         Next
 
         'output the skills
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS
             xwriter.WriteStartElement("SKILL")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", skillNames(i))
@@ -1963,7 +1931,7 @@ Partial Module modMain
             skills(i) = -1
         Next
 
-        For i = 0 To 5
+        For i = 0 To NUM_ABILITIES
             e_mod_abilities(i) = 0
             i_mod_abilities(i) = 0
 
@@ -2083,9 +2051,9 @@ Partial Module modMain
             ReDim perkmap(mi, 4)
 
 
-            ' Exactly 1972 PERK elements are read into rows 1 to 1972, with children in the order
+            ' Exactly mi PERK elements are read into rows 1 to mi, with children in the order
             ' ID, NAME, POS, TYPE. Row 0 stays empty, and GetPerkIndex starts at 1.
-            For i = 1 To 1972
+            For i = 1 To mi
                 reader.ReadStartElement("PERK")
                 reader.ReadStartElement("ID")
                 perkmap(i, 1) = reader.ReadString
@@ -2131,7 +2099,7 @@ Partial Module modMain
         xwriter.WriteStartElement("ORGBENEFIT")
 
         ' Same 0-based index as orgBenefitNames, also written as the ID attribute.
-        For i = 0 To 56
+        For i = 0 To NUM_BENEFITS - 1
             If orgBenefitQLs(i) <> 0 Then
                 xwriter.WriteStartElement("ITEM")
                 xwriter.WriteAttributeString("QL", orgBenefitQLs(i))
@@ -2194,7 +2162,7 @@ Partial Module modMain
         sw.Close()
     End Sub
 
-    Public Sub writeHex(ByRef fn1 As String)
+    Public Sub writeHex(ByRef fn_dump As String)
         Dim fs As FileStream
         Dim br As BinaryReader
         Dim i As Integer
@@ -2202,7 +2170,7 @@ Partial Module modMain
         Dim sw As StreamWriter
         Dim lineOut As String
 
-        fs = New FileStream(fn1, FileMode.Open, FileAccess.Read)
+        fs = New FileStream(fn_dump, FileMode.Open, FileAccess.Read)
         br = New BinaryReader(fs)
 
         sw = New StreamWriter(fn_hex, True, System.Text.Encoding.UTF8)
