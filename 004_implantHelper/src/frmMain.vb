@@ -385,7 +385,7 @@ Public Class frmMain
         For i = 0 To 12
             ' An empty cluster slot reads back as exactly 19 spaces, "...", 19 spaces, so every
             ' emptiness test here and in getImpLine must match that text character for character.
-            If Not impA(i).ShinyCluster = "                   ...                   " Then
+            If Not impA(i).ShinyCluster = SEL_STRING Then
                 ' The minimum cluster QL is the implant QL scaled and rounded up. Shiny uses 0.86,
                 ' Bright 0.84 and Faded 0.82, so QL 200 needs 172, 168 and 164, and QL 1 still
                 ' needs 1.
@@ -400,7 +400,7 @@ Public Class frmMain
                     addShoppingLine(ss, "A) Shiny Cluster (" & impA(i).ShinyCluster & ")", q)
                 End If
             End If
-            If Not impA(i).BrightCluster = "                   ...                   " Then
+            If Not impA(i).BrightCluster = SEL_STRING Then
                 q = Math.Ceiling(impA(i).QL * 0.84)
                 If impA(i).BrightCluster.Substring(impA(i).BrightCluster.Length - 1, 1) = "*" Then
                     addShoppingLine(ss, "B) Bright Jobe Cluster (" & impA(i).BrightCluster & ")", q)
@@ -408,7 +408,7 @@ Public Class frmMain
                     addShoppingLine(ss, "B) Bright Cluster (" & impA(i).BrightCluster & ")", q)
                 End If
             End If
-            If Not impA(i).FadedCluster = "                   ...                   " Then
+            If Not impA(i).FadedCluster = SEL_STRING Then
                 q = Math.Ceiling(impA(i).QL * 0.82)
                 If impA(i).FadedCluster.Substring(impA(i).FadedCluster.Length - 1, 1) = "*" Then
                     addShoppingLine(ss, "C) Faded Jobe Cluster (" & impA(i).FadedCluster & ")", q)
@@ -463,17 +463,17 @@ Public Class frmMain
         s = impSlots(i)
         If impA(i).SorI = "I" Then
             s &= " Implant QL" & impA(i).QL & " : "
-            If Not impA(i).ShinyCluster = "                   ...                   " Then
+            If Not impA(i).ShinyCluster = SEL_STRING Then
                 s &= "Shiny (" & impA(i).ShinyCluster & ") "
             Else
                 s &= "Shiny (Empty) "
             End If
-            If Not impA(i).BrightCluster = "                   ...                   " Then
+            If Not impA(i).BrightCluster = SEL_STRING Then
                 s &= "Bright (" & impA(i).BrightCluster & ") "
             Else
                 s &= "Bright (Empty) "
             End If
-            If Not impA(i).FadedCluster = "                   ...                   " Then
+            If Not impA(i).FadedCluster = SEL_STRING Then
                 s &= "Faded (" & impA(i).FadedCluster & ") "
             Else
                 s &= "Faded (Empty) "
@@ -491,7 +491,7 @@ Public Class frmMain
         Else
             ' cmbProfession index 0 is the "<select profession>" entry, so index 12 is
             ' profNames(11), the profession that gets spirits.
-            If cmbProfession.SelectedIndex = 12 Then
+            If cmbProfession.SelectedIndex = SHADE_ID Then
                 'must be a spirit
                 s &= " Spirit : "
             Else

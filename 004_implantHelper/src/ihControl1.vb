@@ -39,41 +39,41 @@ Partial Public Class ihControl1
             prvProfID = Value
             ' Runs before the label change so cmbSymbSpirit is filled by the time S is shown.
             setSymbsAndSpirits()
-            ' in case type = "I" and prof changes to Enforcer - need to change label
-            If Value = 12 Then
+            ' in case type = "I" and prof changes to Shade - need to change label
+            If Value = SHADE_ID Then
                 If lblType.Text = "I" Then changeLabel()
             End If
         End Set
     End Property
 #End Region
 
-    ' returns "                   ...                   " when nothing selected
+    ' returns SEL_STRING when nothing selected
     Public ReadOnly Property ShinyCluster() As String
         Get
             If cmbShiny.SelectedIndex <> -1 Then
                 Return cmbShiny.Items(cmbShiny.SelectedIndex)
             Else
-                Return "                   ...                   "
+                Return SEL_STRING
             End If
         End Get
     End Property
-    ' returns "                   ...                   " when nothing selected
+    ' returns SEL_STRING when nothing selected
     Public ReadOnly Property BrightCluster() As String
         Get
             If cmbBright.SelectedIndex <> -1 Then
                 Return cmbBright.Items(cmbBright.SelectedIndex)
             Else
-                Return "                   ...                   "
+                Return SEL_STRING
             End If
         End Get
     End Property
-    ' returns "                   ...                   " when nothing selected
+    ' returns SEL_STRING when nothing selected
     Public ReadOnly Property FadedCluster() As String
         Get
             If cmbFaded.SelectedIndex <> -1 Then
                 Return cmbFaded.Items(cmbFaded.SelectedIndex)
             Else
-                Return "                   ...                   "
+                Return SEL_STRING
             End If
         End Get
     End Property
@@ -172,7 +172,7 @@ Partial Public Class ihControl1
 
         ' Index 0 is always this placeholder. changeSpecified treats index 0 as empty, and
         ' updateTT compares against this exact string.
-        cmbShiny.Items.Add("                   ...                   ")
+        cmbShiny.Items.Add(SEL_STRING)
 
         Dim k As Integer
 
@@ -188,7 +188,7 @@ Partial Public Class ihControl1
         Dim clusters_bright() As String = qResults.Split("#")
 
         cmbBright.Items.Clear()
-        cmbBright.Items.Add("                   ...                   ")
+        cmbBright.Items.Add(SEL_STRING)
         For k = 0 To clusters_bright.Length - 1
             cmbBright.Items.Add(clusters_bright(k))
         Next
@@ -199,7 +199,7 @@ Partial Public Class ihControl1
         Dim clusters_faded() As String = qResults.Split("#")
 
         cmbFaded.Items.Clear()
-        cmbFaded.Items.Add("                   ...                   ")
+        cmbFaded.Items.Add(SEL_STRING)
         For k = 0 To clusters_faded.Length - 1
             cmbFaded.Items.Add(clusters_faded(k))
         Next
@@ -218,7 +218,7 @@ Partial Public Class ihControl1
 
         cmbSymbSpirit.Items.Clear()
 
-        cmbSymbSpirit.Items.Add("                   ...                   ")
+        cmbSymbSpirit.Items.Add(SEL_STRING)
 
         For k = 0 To SAndS.Length - 1
             cmbSymbSpirit.Items.Add(SAndS(k))
@@ -256,13 +256,13 @@ Partial Public Class ihControl1
         Dim filtered As Boolean = False
 
         If cmbSymbSpirit.SelectedIndex = -1 Then
-            current_symbiant = "                   ...                   "
+            current_symbiant = SEL_STRING
         Else
             current_symbiant = cmbSymbSpirit.Items(cmbSymbSpirit.SelectedIndex)
         End If
 
         ' This sentinel text means no filter, so the full list is fetched.
-        If cluster = "<select cluster to find>" Then
+        If cluster = FIND_SEL_STRING Then
             sap = getSymbsAndSpiritsBySlotAndProf(prvItemIdx, prvProfID)
         Else
             sap = getFilteredSymbsAndSpiritsBySlotAndProf(current_symbiant, cluster, prvItemIdx, prvProfID)
@@ -278,7 +278,7 @@ Partial Public Class ihControl1
         Else
             cmbSymbSpirit.BackColor = Color.FromName("Window")
             sap = getSymbsAndSpiritsBySlotAndProf(prvItemIdx, prvProfID) ' rerun listing to fill combo
-            sap = "                   ...                   #" + sap
+            sap = SEL_STRING & "#" & sap
             ' Dropping a trailing "#" avoids a blank last item after the split.
             If sap.EndsWith("#") = True Then
                 sap = sap.Substring(0, sap.Length - 1)
@@ -297,8 +297,8 @@ Partial Public Class ihControl1
 
         ' The placeholder heads every list, so an empty slot stays selected after a filter and a
         ' named symbiant can still be removed.
-        If Not res.StartsWith("                   ...                   ") Then
-            cmbSymbSpirit.Items.Add("                   ...                   ")
+        If Not res.StartsWith(SEL_STRING) Then
+            cmbSymbSpirit.Items.Add(SEL_STRING)
         End If
 
         For i = 0 To SAndS.Length - 1
@@ -503,7 +503,7 @@ Partial Public Class ihControl1
     End Sub
 
     Private Sub lblType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblType.Click
-        If prvProfID <> 12 Then
+        If prvProfID <> SHADE_ID Then
             changeLabel()
         End If
     End Sub
@@ -565,7 +565,7 @@ Partial Public Class ihControl1
             s = s.Substring(length + 3)
             s = s.Substring(0, s.Length - 1)
             lblQL.Text = s
-            If SymbiantOrSpirit <> "                   ...                   " Then
+            If SymbiantOrSpirit <> SEL_STRING Then
 
                 ' ihControl.SymbSpiritBonuses (returns bonus string of format X : Y#X : Y
                 qr_sands = Me.SymbSpiritBonuses
@@ -631,14 +631,14 @@ Partial Public Class ihControl1
         Dim s As String = ""
         Dim a As Integer
 
-        If ShinyCluster <> "                   ...                   " Then
+        If ShinyCluster <> SEL_STRING Then
             s += Me.ShinyCluster & " : " & Me.ShinyClusterBonus
         End If
-        If BrightCluster <> "                   ...                   " Then
+        If BrightCluster <> SEL_STRING Then
             If s <> "" Then s += vbLf
             s += Me.BrightCluster & " : " & Me.BrightClusterBonus
         End If
-        If FadedCluster <> "                   ...                   " Then
+        If FadedCluster <> SEL_STRING Then
             If s <> "" Then s += vbLf
             s += Me.FadedCluster & " : " & Me.FadedClusterBonus
         End If

@@ -138,7 +138,7 @@ Public Class ihControl2
     ''' box, so a saved status must be applied after the labels are set.
     ''' </summary>
     Public Sub setLabel(ByVal n As Integer, ByVal l As String, ByVal ql As Integer)
-        If l = "                   ...                   " Then l = "<no cluster>"
+        If l = SEL_STRING Then l = "<no cluster>"
         If n = 1 Then
             If l = "<no cluster>" Then
                 chkShiny.Checked = False

@@ -175,7 +175,7 @@ Module modData
         ' after the prompt.
         ls = res.Split("#"c)
         cmb.Items.Clear()
-        cmb.Items.Add("<select cluster to find>")
+        cmb.Items.Add(FIND_SEL_STRING)
         For i = 0 To ls.Length - 1
             cmb.Items.Add(ls(i))
         Next
@@ -267,22 +267,22 @@ Module modData
             cmd = db_conn.CreateCommand
             ' The padded "..." string is the value an unselected slot holds. Each branch below
             ' builds the query for one pattern of selected and unselected slots.
-            If sname = "                   ...                   " And bname = "                   ...                   " And fname = "                   ...                   " Then
+            If sname = SEL_STRING And bname = SEL_STRING And fname = SEL_STRING Then
                 data_result = ""
                 sql = ""
-            ElseIf sname = "                   ...                   " And bname = "                   ...                   " And fname <> "                   ...                   " Then
+            ElseIf sname = SEL_STRING And bname = SEL_STRING And fname <> SEL_STRING Then
                 ' Unselected slots are matched to ImplantMatrix ID 117 rather than by name, so the
                 ' row looked up is the one for exactly this combination.
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C3, Ability WHERE C3.LongName = '" & escapeSql(fname) & "' AND C3.ClusterID = ImplantMatrix.FadedID AND ImplantMatrix.BrightID = 117 AND ImplantMatrix.ShinyID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
-            ElseIf sname = "                   ...                   " And bname <> "                   ...                   " And fname = "                   ...                   " Then
+            ElseIf sname = SEL_STRING And bname <> SEL_STRING And fname = SEL_STRING Then
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C2, Ability WHERE C2.LongName = '" & escapeSql(bname) & "' AND C2.ClusterID = ImplantMatrix.BrightID AND ImplantMatrix.FadedID = 117 AND ImplantMatrix.ShinyID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
-            ElseIf sname <> "                   ...                   " And bname = "                   ...                   " And fname = "                   ...                   " Then
+            ElseIf sname <> SEL_STRING And bname = SEL_STRING And fname = SEL_STRING Then
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C1, Ability WHERE C1.LongName = '" & escapeSql(sname) & "' AND C1.ClusterID = ImplantMatrix.ShinyID AND ImplantMatrix.BrightID = 117 AND ImplantMatrix.FadedID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
-            ElseIf sname = "                   ...                   " And bname <> "                   ...                   " And fname <> "                   ...                   " Then
+            ElseIf sname = SEL_STRING And bname <> SEL_STRING And fname <> SEL_STRING Then
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C2, Cluster AS C3, Ability WHERE C2.LongName = '" & escapeSql(bname) & "' AND C3.LongName = '" & escapeSql(fname) & "' AND C2.ClusterID = ImplantMatrix.BrightID AND C3.ClusterID = ImplantMatrix.FadedID AND ImplantMatrix.ShinyID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
-            ElseIf sname <> "                   ...                   " And bname <> "                   ...                   " And fname = "                   ...                   " Then
+            ElseIf sname <> SEL_STRING And bname <> SEL_STRING And fname = SEL_STRING Then
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C1, Cluster AS C2, Ability WHERE C1.LongName = '" & escapeSql(sname) & "' AND C2.LongName = '" & escapeSql(bname) & "' AND C1.ClusterID = ImplantMatrix.ShinyID AND C2.ClusterID = ImplantMatrix.BrightID AND ImplantMatrix.FadedID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
-            ElseIf sname <> "                   ...                   " And bname = "                   ...                   " And fname <> "                   ...                   " Then
+            ElseIf sname <> SEL_STRING And bname = SEL_STRING And fname <> SEL_STRING Then
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C1, Cluster AS C3, Ability WHERE C1.LongName = '" & escapeSql(sname) & "' AND C3.LongName = '" & escapeSql(fname) & "' AND C1.ClusterID = ImplantMatrix.ShinyID AND C3.ClusterID = ImplantMatrix.FadedID AND ImplantMatrix.BrightID = 117 AND ImplantMatrix.AbilityID = Ability.AbilityID"
             Else
                 sql = "SELECT Ability.Name, ImplantMatrix.TreatQL1, ImplantMatrix.TreatQL200, ImplantMatrix.TreatQL201, ImplantMatrix.TreatQL300, ImplantMatrix.AbilityQL1, ImplantMatrix.AbilityQL200, ImplantMatrix.AbilityQL201, ImplantMatrix.AbilityQL300 FROM ImplantMatrix, Cluster AS C1, Cluster AS C2, Cluster AS C3, Ability WHERE C1.LongName = '" & escapeSql(sname) & "' AND C2.LongName = '" & escapeSql(bname) & "' AND C3.LongName = '" & escapeSql(fname) & "' AND C1.ClusterID = ImplantMatrix.ShinyID AND C2.ClusterID = ImplantMatrix.BrightID AND C3.ClusterID = ImplantMatrix.FadedID AND ImplantMatrix.AbilityID = Ability.AbilityID"
@@ -341,7 +341,7 @@ Module modData
         Dim parse(2) As String
 
         ' The placeholder means no symbiant is selected, so there are no requirements to report.
-        If sname = "                   ...                   " Then Return ""
+        If sname = SEL_STRING Then Return ""
 
         Dim i As Integer
         i = sname.IndexOf("(QL")
@@ -390,21 +390,21 @@ Module modData
         Dim fadedrec As String = ""
 
         ' Process queries only if at least one slot is selected
-        If sname <> "                   ...                   " Or bname <> "                   ...                   " Or fname <> "                   ...                   " Then
+        If sname <> SEL_STRING Or bname <> SEL_STRING Or fname <> SEL_STRING Then
             ' SHINY
-            If sname = "                   ...                   " Then
+            If sname = SEL_STRING Then
                 ' abilities goes into IN (...) verbatim, so it must already be a comma-separated
                 ' list of quoted string literals.
                 Try
                     ' One branch always applies, because this slot is unselected and the outer
                     ' check guarantees another slot is selected, so sql is always set here.
-                    If bname <> "                   ...                   " And fname <> "                   ...                   " Then
+                    If bname <> SEL_STRING And fname <> SEL_STRING Then
                         ' With both other slots fixed, each cluster appears once. The one-slot
                         ' queries below use DISTINCT because the free slot repeats each pair.
                         sql = "SELECT C1.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C2.LongName = '" & escapeSql(bname) & "' AND C3.LongName = '" & escapeSql(fname) & "' AND C1.LongName <> '- Empty -'"
-                    ElseIf bname = "                   ...                   " And fname <> "                   ...                   " Then
+                    ElseIf bname = SEL_STRING And fname <> SEL_STRING Then
                         sql = "SELECT DISTINCT C1.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C3.LongName = '" & escapeSql(fname) & "' AND C1.LongName <> '- Empty -' "
-                    ElseIf bname <> "                   ...                   " And fname = "                   ...                   " Then
+                    ElseIf bname <> SEL_STRING And fname = SEL_STRING Then
                         sql = "SELECT DISTINCT C1.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C2.LongName = '" & escapeSql(bname) & "' AND C1.LongName <> '- Empty -' "
                     End If
                     cmd = db_conn.CreateCommand
@@ -432,13 +432,13 @@ Module modData
             End If
 
             ' BRIGHT
-            If bname = "                   ...                   " Then
+            If bname = SEL_STRING Then
                 Try
-                    If sname <> "                   ...                   " And fname <> "                   ...                   " Then
+                    If sname <> SEL_STRING And fname <> SEL_STRING Then
                         sql = "SELECT C2.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C1.LongName = '" & escapeSql(sname) & "' AND C3.LongName = '" & escapeSql(fname) & "' AND C2.LongName <> '- Empty -'"
-                    ElseIf sname = "                   ...                   " And fname <> "                   ...                   " Then
+                    ElseIf sname = SEL_STRING And fname <> SEL_STRING Then
                         sql = "SELECT DISTINCT C2.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C3.LongName = '" & escapeSql(fname) & "' AND C2.LongName <> '- Empty -'"
-                    ElseIf sname <> "                   ...                   " And fname = "                   ...                   " Then
+                    ElseIf sname <> SEL_STRING And fname = SEL_STRING Then
                         sql = "SELECT DISTINCT C2.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C1.LongName = '" & escapeSql(sname) & "' AND C2.LongName <> '- Empty -' "
                     End If
                     cmd = db_conn.CreateCommand
@@ -465,13 +465,13 @@ Module modData
             End If
 
             ' FADED
-            If fname = "                   ...                   " Then
+            If fname = SEL_STRING Then
                 Try
-                    If sname <> "                   ...                   " And bname <> "                   ...                   " Then
+                    If sname <> SEL_STRING And bname <> SEL_STRING Then
                         sql = "SELECT C3.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C1.LongName = '" & escapeSql(sname) & "' AND C2.LongName = '" & escapeSql(bname) & "' AND C3.LongName <> '- Empty -'"
-                    ElseIf sname = "                   ...                   " And bname <> "                   ...                   " Then
+                    ElseIf sname = SEL_STRING And bname <> SEL_STRING Then
                         sql = "SELECT DISTINCT C3.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C2.LongName = '" & escapeSql(bname) & "' AND C3.LongName <> '- Empty -'"
-                    ElseIf sname <> "                   ...                   " And bname = "                   ...                   " Then
+                    ElseIf sname <> SEL_STRING And bname = SEL_STRING Then
                         sql = "SELECT DISTINCT C3.LongName, Ability.Name FROM ImplantMatrix, Ability, Cluster AS C1, Cluster AS C2, Cluster AS C3 WHERE ImplantMatrix.AbilityID = Ability.AbilityID AND Ability.Name IN (" & abilities & ") AND ImplantMatrix.ShinyID = C1.ClusterID AND ImplantMatrix.BrightID = C2.ClusterID AND ImplantMatrix.FadedID = C3.ClusterID AND C1.LongName = '" & escapeSql(sname) & "' AND C3.LongName <> '- Empty -'"
                     End If
                     cmd = db_conn.CreateCommand
@@ -518,13 +518,13 @@ Module modData
     ''' 0.75 × 100 × 2 = 150. Returns -1 when no slot qualifies.
     ''' </summary>
     Function getImplantNPReqs(ByVal sname As String, ByVal bname As String, ByVal fname As String, ByVal ql As Integer) As Integer
-        If sname <> "                   ...                   " And sname.IndexOf("*") = -1 Then
+        If sname <> SEL_STRING And sname.IndexOf("*") = -1 Then
             ' "/" is floating-point division in VB, so NPReq/200 keeps its fraction until CInt
             ' rounds.
             Return CInt(ql * (getNPReqFromName(sname) / 200))
-        ElseIf bname <> "                   ...                   " And bname.IndexOf("*") = -1 Then
+        ElseIf bname <> SEL_STRING And bname.IndexOf("*") = -1 Then
             Return CInt(0.75 * ql * (getNPReqFromName(bname) / 200))
-        ElseIf fname <> "                   ...                   " And fname.IndexOf("*") = -1 Then
+        ElseIf fname <> SEL_STRING And fname.IndexOf("*") = -1 Then
             Return CInt(0.5 * ql * (getNPReqFromName(fname) / 200))
         End If
         Return -1

@@ -118,7 +118,7 @@ Module modMain
         objFrmMain.lvBenefit3.Items.Clear()
 
         'First go through all the implant and spirit/symbiant slots, building up one big sorted list of all the benefits:
-        For i = 0 To SHADE_ID
+        For i = 0 To 12
             'for implants, add the benefits sepperatly for each cluster:
             If impA(i).SorI = "I" Then
                 ' SEL_STRING marks a cluster slot left empty; it must not become a benefit key.
@@ -154,7 +154,7 @@ Module modMain
                 aoe = getAlienEyeBonuses(impA(i).QL)
                 ' Bonus strings are "#"-separated tokens of the form "name : value". Every token
                 ' must contain " : ", or IndexOf returns -1 and Substring throws.
-                tokens = aoe.Split(CType("#", Char()))
+                tokens = aoe.Split("#"c)
                 For j = 0 To tokens.Length - 1
                     pos = tokens(j).IndexOf(" : ")
                     reqsTemp = tokens(j).Substring(0, pos)
@@ -170,7 +170,7 @@ Module modMain
                 If impA(i).SymbiantOrSpirit <> SEL_STRING Then
                     'for spirits/symbiants, add the benefits at once:
                     aoe = impA(i).SymbSpiritBonuses
-                    tokens = aoe.Split(CType("#", Char()))
+                    tokens = aoe.Split("#"c)
                     For j = 0 To tokens.Length - 1
                         pos = tokens(j).IndexOf(" : ")
                         reqsTemp = tokens(j).Substring(0, pos)
@@ -206,7 +206,7 @@ Module modMain
 
         objFrmMain.lvReqs.Items.Clear()
 
-        For i = 0 To SHADE_ID
+        For i = 0 To 12
             reqsTemp = impA(i).Requisites
             npReqs = impA(i).NPRequisites
             lvi = New ListViewItem(impSlots(i))
@@ -225,7 +225,7 @@ Module modMain
                 If impA(i).SorI = "I" Then
                     ' Implant requisites need at least three "|"-separated fields. The second and
                     ' third are joined into one column.
-                    reqsTokens = reqsTemp.Split(CType("|", Char()))
+                    reqsTokens = reqsTemp.Split("|"c)
                     lvi.SubItems.Add(reqsTokens(0))
                     lvi.SubItems.Add("n/a")
                     lvi.SubItems.Add(reqsTokens(1) & " " & reqsTokens(2))
@@ -238,7 +238,7 @@ Module modMain
                 Else
                     ' Other slots use the same three fields in a different order: the second field
                     ' comes first, then the first.
-                    reqsTokens = reqsTemp.Split(CType("|", Char()))
+                    reqsTokens = reqsTemp.Split("|"c)
                     lvi.SubItems.Add(reqsTokens(1))
                     lvi.SubItems.Add(reqsTokens(0))
                     lvi.SubItems.Add(reqsTokens(2))
@@ -261,7 +261,7 @@ Module modMain
 
         objFrmMain.lvSuggest.Items.Clear()
 
-        For i = 0 To SHADE_ID
+        For i = 0 To 12
 
             'for implants, build the suggestions
             If impA(i).SorI = "I" Then
@@ -269,12 +269,12 @@ Module modMain
                 If result <> "" Then
                     ' The result is "|"-separated groups of ","-separated entries. Each entry must
                     ' split on "=" into at least three values. Empty groups are skipped.
-                    tokens = result.Split(CType("|", Char()))
+                    tokens = result.Split("|"c)
                     For j = 0 To tokens.Length - 1
                         If tokens(j).Length > 0 Then
-                            entries = tokens(j).Split(CType(",", Char()))
+                            entries = tokens(j).Split(","c)
                             For k = 0 To entries.Length - 1
-                                values = entries(k).Split(CType("=", Char()))
+                                values = entries(k).Split("="c)
                                 lvi = New ListViewItem(impSlots(i))
                                 lvi.SubItems.Add(values(0))
                                 lvi.SubItems.Add(values(1))
@@ -293,7 +293,7 @@ Module modMain
     ''' </summary>
     Public Sub doReset()
         Dim i As Integer
-        For i = 0 To SHADE_ID
+        For i = 0 To 12
             impA(i).resetAll()
             shopA(i).clearAll()
         Next i
@@ -425,7 +425,7 @@ Module modMain
             objFrmMain.lvBenefit3.Items.Clear()
 
             For Each entry In sortList
-                splitList = CStr(entry.Key).Split(CType("|", Char()))
+                splitList = CStr(entry.Key).Split("|"c)
                 lvi = New ListViewItem(CStr(entry.Value))
                 ' Trimming the zeros from "00000" would leave an empty string, so zero is written
                 ' out.
@@ -456,10 +456,10 @@ Module modMain
         Dim sr As New System.IO.StreamReader(dbPath & "\ih_windows.ini"), line As String
 
         line = sr.ReadLine()
-        objFrmMain.Width = CInt(line.Split(CType("=", Char()))(1))
+        objFrmMain.Width = CInt(line.Split("="c)(1))
 
         line = sr.ReadLine()
-        objFrmMain.Height = CInt(line.Split(CType("=", Char()))(1))
+        objFrmMain.Height = CInt(line.Split("="c)(1))
 
         sr.Close()
     End Sub

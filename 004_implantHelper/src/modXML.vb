@@ -177,13 +177,13 @@ Module modXML
           .WriteElementString("QL", impA(z).QL)
           ' Placeholder text marks an empty cluster and is not written; loadXML reads an omitted
           ' cluster back as an empty string.
-          If impA(z).ShinyCluster <> "                   ...                   " Then
+          If impA(z).ShinyCluster <> SEL_STRING Then
             .WriteElementString("SHINY", impA(z).ShinyCluster)
           End If
-          If impA(z).BrightCluster <> "                   ...                   " Then
+          If impA(z).BrightCluster <> SEL_STRING Then
             .WriteElementString("BRIGHT", impA(z).BrightCluster)
           End If
-          If impA(z).FadedCluster <> "                   ...                   " Then
+          If impA(z).FadedCluster <> SEL_STRING Then
             .WriteElementString("FADED", impA(z).FadedCluster)
           End If
           .WriteEndElement()
@@ -193,7 +193,7 @@ Module modXML
           .WriteEndElement()
         Else
           .WriteStartElement("S_ITEM")
-          If impA(z).SymbiantOrSpirit <> "                   ...                   " Then
+          If impA(z).SymbiantOrSpirit <> SEL_STRING Then
             .WriteElementString("NAME", impA(z).SymbiantOrSpirit)
           End If
           .WriteEndElement()
