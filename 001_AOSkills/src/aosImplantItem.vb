@@ -122,7 +122,7 @@ Public Class aosImplantItem
         End Get
         Set(ByVal value As Integer)
             prvProfID = value
-            If value = 11 Then
+            If value = SHADE_ID Then
                 If lblType.Text = "A" Then
                     Call changeLabel()
                 End If
@@ -409,8 +409,8 @@ Public Class aosImplantItem
         ElseIf SorI = "A" Then
             ' This is the fixed id pair for type A. setMaxQL and updateMods use the same two
             ' numbers.
-            lo_aoid = 252986
-            hi_aoid = 252987
+            lo_aoid = EOE_LO_AOID
+            hi_aoid = EOE_HI_AOID
         ElseIf SorI = "C" Then
             lo_aoid = CyborgImplantAOID(0, ItemIdx)
             hi_aoid = CyborgImplantAOID(1, ItemIdx)
@@ -424,7 +424,7 @@ Public Class aosImplantItem
             Call setSymbsAndSpirits(False, True)
         ElseIf SorI = "A" Then
             If CheckReqs Then
-                MaxQL = determineLimit(getRequirements(252986), getQL(252986), getRequirements(252987), getQL(252987))
+                MaxQL = determineLimit(getRequirements(EOE_LO_AOID), getQL(EOE_LO_AOID), getRequirements(EOE_HI_AOID), getQL(EOE_HI_AOID))
             Else
                 MaxQL = 300
             End If
@@ -506,7 +506,7 @@ Public Class aosImplantItem
             ' mods layout: 0 to 68 are skills, 69 to 74 the six abilities, 75 hp and 76 np. These
             ' additions are undone by the matching subtractions on unlock, so the item and its QL
             ' must stay the same while locked.
-            For idx As Integer = 0 To 68
+            For idx As Integer = 0 To NUM_SKILLS - 1
                 skillsCA(idx).Implant += mods(idx)
             Next
             For idx As Integer = 69 To 74
@@ -520,11 +520,11 @@ Public Class aosImplantItem
             ' Slots 77 to 130 of mods feed the stats with ids 400 to 453. The offset idx + 69 + 6
             ' + 2 skips 69 skills, 6 abilities and the two pools, so idx 0 reads mods(77) and idx
             ' 53 reads mods(130), the last element.
-            For idx As Integer = 0 To 53
+            For idx As Integer = 0 To NUM_OTHER_STATS - 1
                 Dim lulz As Integer = statDSP.findById(idx + 400)
 
                 If Not lulz = -1 Then
-                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) + mods((idx) + 69 + 6 + 2)
+                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) + mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
                 End If
             Next
 
@@ -549,7 +549,7 @@ Public Class aosImplantItem
             getImplantAOIDs(lo_aoid, hi_aoid)
             getItemModifiers(lo_aoid, hi_aoid, QL, mods)
             noRecalc = True
-            For idx As Integer = 0 To 68
+            For idx As Integer = 0 To NUM_SKILLS - 1
                 skillsCA(idx).Implant -= mods(idx)
             Next
             For idx As Integer = 69 To 74
@@ -562,11 +562,11 @@ Public Class aosImplantItem
 
             ' This mirrors the lock loop. Both loops must use the same index mapping, or the
             ' values drift on every lock cycle.
-            For idx As Integer = 0 To 53
+            For idx As Integer = 0 To NUM_OTHER_STATS - 1
                 Dim lulz As Integer = statDSP.findById(idx + 400)
 
                 If Not lulz = -1 Then
-                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) - mods((idx) + 69 + 6 + 2)
+                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) - mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
                 End If
             Next
 
@@ -1007,7 +1007,7 @@ Public Class aosImplantItem
 
     Private Sub lblType_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblType.Click
         If chkLock.Checked = True Then Exit Sub
-        If prvProfID = 11 Then
+        If prvProfID = SHADE_ID Then
             Exit Sub
         End If
 
@@ -1230,7 +1230,7 @@ Public Class aosImplantItem
             Else
                 ' A full ability name becomes its abbreviation, so "Intelligence" gives "Int".
                 ' Anything that is not three letters long after that shows as "???".
-                For idx As Integer = 0 To 5
+                For idx As Integer = 0 To NUM_ATTRS - 1
                     If abilityFull(idx) = tips Then
                         tips = abilityAbrev(idx)
                     End If
@@ -1308,8 +1308,8 @@ Public Class aosImplantItem
 
         ElseIf lblType.Text = "A" Then
 
-            impAOID(0) = 252986
-            impAOID(1) = 252987
+            impAOID(0) = EOE_LO_AOID
+            impAOID(1) = EOE_HI_AOID
 
         ElseIf lblType.Text = "C" Then
 

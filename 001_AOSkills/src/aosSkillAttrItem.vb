@@ -2,13 +2,13 @@ Public Class aosSkillAttrItem
     Dim prvBaseValue As Integer = 0
     Dim prvIPTracker As Integer = 0
     Dim prvLastIPTracker As Integer = 0
-    Dim prvMaxImprove As Integer = 3
+    Dim prvMaxImprove As Integer = INIT_MAX_IMPROVE
     Dim prvTrickleDown As Integer = 0
     Dim prvItemName As String = "Name"
     Dim prvItemID As Integer = -1
     Dim prvBreedID As Integer = 0
     Dim prvProfID As Integer = 0
-    Dim prvIPLeft As Integer = 1500
+    Dim prvIPLeft As Integer = INIT_AVAIL_IP
     Dim prvUseHandler As Boolean = False
     Dim prvTabPage As TabPage
     Dim prvHandler As EventHandler

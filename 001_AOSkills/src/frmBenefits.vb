@@ -28,13 +28,13 @@ Public Class frmBenefits
         noRecalc = True
         prv_AdjustOrgBenefits(appliedMods, -1)
         ' reset all benefits to zero
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             ' Six attributes, matching modifier slots 69 to 74.
             attrCA(i).Misc = 0
         Next i
 
         ' 69 skills, matching modifier slots 0 to 68.
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).Misc = 0
         Next i
 
@@ -366,10 +366,10 @@ Public Class frmBenefits
         prv_AdjustOrgBenefits(appliedMods, -1)
 
         Dim i As Integer
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).Misc = 0
         Next i
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).Misc = 0
         Next i
         hpCA.Misc = 0
@@ -440,11 +440,11 @@ Public Class frmBenefits
     End Sub
     Private Sub frmBenefits_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' put form in the same place as last time it was displayed this session
-        Me.Top = form_positions(4, 0)
+        Me.Top = form_positions(FORM_ORG, FORM_TOP)
         ' Row 4 of form_positions holds this form's top, left, width and height.
-        Me.Left = form_positions(4, 1)
-        Me.Width = form_positions(4, 2)
-        Me.Height = form_positions(4, 3)
+        Me.Left = form_positions(FORM_ORG, FORM_LEFT)
+        Me.Width = form_positions(FORM_ORG, FORM_WIDTH)
+        Me.Height = form_positions(FORM_ORG, FORM_HEIGHT)
 
         fmBeneShown = True
     End Sub

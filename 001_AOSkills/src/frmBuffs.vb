@@ -22,7 +22,7 @@ Public Class frmBuffs
 
         cmbProfSelector.Items.Clear()
 
-        For i = 0 To 13
+        For i = 0 To NUM_PROFS - 1
             'add the current profession to the list
             cmbProfSelector.Items.Add(profNames(i))
         Next i
@@ -33,10 +33,10 @@ Public Class frmBuffs
 
 
         'Now do the autopositioning
-        Top = form_positions(3, 0)
-        Left = form_positions(3, 1)
-        Width = form_positions(3, 2)
-        Height = form_positions(3, 3)
+        Top = form_positions(FORM_BUFF, FORM_TOP)
+        Left = form_positions(FORM_BUFF, FORM_LEFT)
+        Width = form_positions(FORM_BUFF, FORM_WIDTH)
+        Height = form_positions(FORM_BUFF, FORM_HEIGHT)
         'and set the flag
         fmBuffShown = True
     End Sub
@@ -299,10 +299,10 @@ Public Class frmBuffs
         Dim oldnoRecalc As Boolean = noRecalc
         noRecalc = True
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).Buff = 0
         Next
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).Buff = 0
         Next
         hpCA.Buff = 0

@@ -11,7 +11,7 @@ Public Class frmImplants
         Dim i As Integer
 
         'create the Implants
-        For i = 0 To 12
+        For i = 0 To MAX_IMPS
             Call impA.AddNewImp(Me, i)
             Call impA(i).loadClusters()
             ' The dummy handler is attached while profession and breed are set, so any change
@@ -85,10 +85,10 @@ Public Class frmImplants
 
         ' Totals are cleared first because every change re-sums all slots; without this, bonuses
         ' would pile up on each event.
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).Implant = 0
         Next i
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).Implant = 0
         Next i
         hpCA.Implant = 0
@@ -120,7 +120,7 @@ Public Class frmImplants
             ElseIf impA(i).SorI = "A" Then
                 Call impA(i).getImplantAOIDs(firstAOID, secondAOID)
                 Call getItemModifiers(firstAOID, secondAOID, impA(i).QL, modifiers)
-                For j = 0 To 68
+                For j = 0 To NUM_SKILLS - 1
                     ' Modifiers are subtracted, so a value of -4 raises the total by 4.
                     skillsCA(j).Implant = skillsCA(j).Implant - modifiers(j)
                 Next j
@@ -209,7 +209,7 @@ Public Class frmImplants
 
         Dim i As Integer
 
-        For i = 0 To 12
+        For i = 0 To MAX_IMPS
             Call impA(i).Reset()
         Next i
 
@@ -219,12 +219,12 @@ Public Class frmImplants
 
         ' Column order here is top, left, width, height, so height reads column 3 and width column
         ' 2.
-        Me.Top = form_positions(2, 0)
-        Me.Left = form_positions(2, 1)
-        Me.Height = form_positions(2, 3)
-        Me.Width = form_positions(2, 2)
+        Me.Top = form_positions(FORM_IMPLANT, FORM_TOP)
+        Me.Left = form_positions(FORM_IMPLANT, FORM_LEFT)
+        Me.Height = form_positions(FORM_IMPLANT, FORM_HEIGHT)
+        Me.Width = form_positions(FORM_IMPLANT, FORM_WIDTH)
         ' Setting Checked raises CheckedChanged when the value differs.
-        Me.chkReqs.Checked = check_reqs(1)
+        Me.chkReqs.Checked = check_reqs(CHECK_IMPLANT)
         fmImplantShown = True
 
 

@@ -74,7 +74,7 @@ Partial Public Class frmMain
 
             ' Six attribute columns are checked. Only attributes with a share above zero are
             ' listed, and a share of 0.5 prints as "50%".
-            For ctr = 0 To 5
+            For ctr = 0 To NUM_ATTRS - 1
                 If skillAbilities(id - 100, ctr) > 0 Then
                     ' A separator goes only between entries, never before the first.
                     If hasStuff Then tmpStr &= ", "

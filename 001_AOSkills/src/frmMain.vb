@@ -108,8 +108,8 @@ Partial Public Class frmMain
     '  to it, so the function knows which # to push into each control.
     Private Sub SetupSkills(ByRef objSkill As aosSkillAttrItem, ByVal top_pos As Integer, ByVal trickle As Integer)
         SetupAOSControl(objSkill, top_pos)               'Setup controls
-        ' Every skill starts at 5 whatever the breed or profession.
-        objSkill.BaseValue = 5                          'Base value is 5
+        ' Every skill starts at BASE_SKILL whatever the breed or profession.
+        objSkill.BaseValue = BASE_SKILL                 'Base value is 5
 
         objSkill.TrickleDown = trickle
     End Sub
@@ -131,7 +131,7 @@ Partial Public Class frmMain
         Dim objAttr As aosSkillAttrItem                      'AOS Control object to store the control we're going to add
         Dim tmp(5) As Integer                                'Array to hold the latest attr values.
         ' Both tables are indexed by skill number and must keep exactly 69 entries in the order of
-        ' skillNames. This matches the 0 To 68 loops here, in the handlers and in printing.
+        ' skillNames. This matches the NUM_SKILLS loops here, in the handlers and in printing.
         Dim tabpages() As TabPage = {tabSkills1, tabSkills1, tabSkills2, tabSkills3, tabSkills3, _
                 tabSkills3, tabSkills7, tabSkills10, tabSkills2, tabSkills2, _
                 tabSkills2, tabSkills2, tabSkills2, tabSkills2, tabSkills1, _
@@ -161,12 +161,12 @@ Partial Public Class frmMain
         ' The list order must match profNames and breedNames. SelectedIndex is used directly as an
         ' index into those and into the breed tables.
         cmbProf.Items.Clear()
-        For i = 0 To 13                                      'Add the professions to the cmbProf dropdown
+        For i = 0 To NUM_PROFS - 1                                      'Add the professions to the cmbProf dropdown
             cmbProf.Items.Add(profNames(i))
         Next
 
         cmbBreed.Items.Clear()
-        For i = 0 To 3                                       'Add the breeds to cmbBreed
+        For i = 0 To NUM_BREEDS - 1                                       'Add the breeds to cmbBreed
             cmbBreed.Items.Add(breedNames(i))
         Next
 
@@ -181,7 +181,7 @@ Partial Public Class frmMain
 
         attrCA = New aosSkillAttrItemArray
 
-        For i = 0 To 5                                       'Initialize the attributes. Same for both classes.
+        For i = 0 To NUM_ATTRS - 1                                       'Initialize the attributes. Same for both classes.
             objAttr = attrCA.AddNewNUD(tabAttr, attrNames(i), i)            'Create a new aosSkillAttrItem and add it to the array.
             tmp(i) = SetupAttrs(objAttr, i)                           'Call the function to setup and return the base value
         Next
@@ -189,7 +189,7 @@ Partial Public Class frmMain
         skillsCA = New aosSkillAttrItemArray                 'Initialize the skills and others.
 
         'Creates a new aosSkillAttrItem and add it to the array.
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             ' Skills are numbered 100 to 168, apart from the 0 to 5 used for attributes and the
             ' 200 and 201 given to hit and nano points.
             objAttr = skillsCA.AddNewNUD(tabpages(i), skillNames(i), 100 + i)
@@ -252,10 +252,10 @@ Partial Public Class frmMain
         ' The single full recalculation after all the held-off updates.
         recalcIP()                                          'Recalc the IP
         ' The column order of form_positions(0, ...) is top, left, width, height.
-        Me.Top = form_positions(0, 0)                        'Set form's position and size.
-        Me.Left = form_positions(0, 1)
-        Me.Height = form_positions(0, 3)
-        Me.Width = form_positions(0, 2)
+        Me.Top = form_positions(FORM_MAIN, FORM_TOP)                        'Set form's position and size.
+        Me.Left = form_positions(FORM_MAIN, FORM_LEFT)
+        Me.Height = form_positions(FORM_MAIN, FORM_HEIGHT)
+        Me.Width = form_positions(FORM_MAIN, FORM_WIDTH)
 
         tmpForm.Hide()                                      'Hide the splash screen
 
@@ -364,11 +364,11 @@ Partial Public Class frmMain
         tmp_nr = noRecalc
         noRecalc = True
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).ProfID = cmbProf.SelectedIndex
         Next
 
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).ProfID = cmbProf.SelectedIndex
         Next
 
@@ -426,7 +426,7 @@ Partial Public Class frmMain
         '' We only setup the attributes and abilities for the implants (levels will be set later)
         If impA.Count > 0 Then
             ' Once any implant entries exist, all 13 (0 To 12) are assumed present.
-            For tmpLS = 0 To 12
+            For tmpLS = 0 To MAX_IMPS
                 impA(tmpLS).Reset()
                 impA(tmpLS).ProfessionID = cmbProf.SelectedIndex
             Next
@@ -460,13 +460,13 @@ Partial Public Class frmMain
         tmp_nr = noRecalc
         noRecalc = True
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             ' Only attributes take a breed-dependent base; skills keep the fixed base of 5.
             attrCA(i).BaseValue = breedInit(cmbBreed.SelectedIndex, i)
             attrCA(i).BreedID = cmbBreed.SelectedIndex
         Next
 
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).BreedID = cmbBreed.SelectedIndex
         Next
 
@@ -519,7 +519,7 @@ Partial Public Class frmMain
         '' Now setup the attributes, etc
         '' We only setup the attributes and abilities for the implants (levels will be set later)
         If impA.Count > 0 Then
-            For tmpLS = 0 To 12
+            For tmpLS = 0 To MAX_IMPS
                 impA(tmpLS).BreedID = cmbBreed.SelectedIndex
             Next
         End If
@@ -654,7 +654,7 @@ Partial Public Class frmMain
         ' Holding recalculation for the six changes gives one recalcIP instead of six.
         noRecalc = True
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).Improvement = attrCA(i).MaxImprove
         Next i
 
@@ -718,7 +718,7 @@ Partial Public Class frmMain
         printLine("Profession: " & profNames(cmbProf.SelectedIndex) & " (Level " & nudLevel.Value & ")", specialfont, current_y, e)
         printLine("", specialfont, current_y, e)
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             ' fixWidth pads names to 16 characters. With the monospaced Courier New font, the
             ' colons line up with the 16-character Hit Points and Nano Points labels below.
             printLine(fixWidth((attrNames(CInt(i))), 16, True) + ": " + formatItem(attrCA(i)), specialfont, current_y, e)
@@ -726,7 +726,7 @@ Partial Public Class frmMain
 
         printLine("", specialfont, current_y, e)
 
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             printLine(fixWidth((skillNames(i)), 16, True) + ": " + formatItem(skillsCA(i)), specialfont, current_y, e)
         Next
 

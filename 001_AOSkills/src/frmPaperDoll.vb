@@ -409,23 +409,23 @@ Public Class frmPaperDoll
         Dim ctrlCA As Integer
 
         'set the attributes other field for each attribute
-        For ctrlCA = 0 To 5
-            attrCA(ctrlCA).Other = combinedAttributeMods(ctrlCA, 0)
+        For ctrlCA = 0 To NUM_ATTRS - 1
+            attrCA(ctrlCA).Other = combinedAttributeMods(ctrlCA, EQUIP_MODS)
         Next
 
         'recalculate Improved Points
         recalcIP()
 
         'set the skill other field for each skill
-        For ctrlCA = 0 To 68
-            skillsCA(ctrlCA).Other = combinedSkillMods(ctrlCA, 0)
+        For ctrlCA = 0 To NUM_SKILLS - 1
+            skillsCA(ctrlCA).Other = combinedSkillMods(ctrlCA, EQUIP_MODS)
         Next
         'recalculate Improved Points
         recalcIP()
 
         'now do additional stats like HP, NP, etc.
-        hpCA.Other = combinedHPNPMods(0, 0)
-        npCA.Other = combinedHPNPMods(1, 0)
+        hpCA.Other = combinedHPNPMods(0, EQUIP_MODS)
+        npCA.Other = combinedHPNPMods(1, EQUIP_MODS)
 
         'now update the non-CA stats (like attack rating, additional damage, etc
         PopulateOtherStats()
@@ -511,12 +511,12 @@ Public Class frmPaperDoll
 
         ' form_positions row 1 holds this form's top, left, width and height in columns 0, 1, 2
         ' and 3.
-        Me.Top = form_positions(1, 0)
-        Me.Left = form_positions(1, 1)
-        Me.Height = form_positions(1, 3)
-        Me.Width = form_positions(1, 2)
+        Me.Top = form_positions(FORM_EQUP, FORM_TOP)
+        Me.Left = form_positions(FORM_EQUP, FORM_LEFT)
+        Me.Height = form_positions(FORM_EQUP, FORM_HEIGHT)
+        Me.Width = form_positions(FORM_EQUP, FORM_WIDTH)
 
-        chkReqs.Checked = check_reqs(0)
+        chkReqs.Checked = check_reqs(CHECK_EQUIP)
 
         fmPDollShown = True
     End Sub
@@ -611,7 +611,7 @@ Public Class frmPaperDoll
 
         Call getItemModifiers(loAOID, hiAOID, ql, itemModifierArray)
 
-        For index = 0 To 68
+        For index = 0 To NUM_SKILLS - 1
             If Not itemModifierArray(index) = 0 Then
                 matchedAOSID = index
 
@@ -624,10 +624,10 @@ Public Class frmPaperDoll
             End If
         Next
 
-        For index = 0 To 5
-            If Not itemModifierArray(index + 69) = 0 Then
+        For index = 0 To NUM_ATTRS - 1
+            If Not itemModifierArray(index + NUM_SKILLS) = 0 Then
                 matchedAOSID = index + 200
-                modifier = itemModifierArray(index + 69)
+                modifier = itemModifierArray(index + NUM_SKILLS)
                 printstring = objSkillDict.Find_AOSName_From_AOInternalID(objSkillDict.Find_AOInternalID_From_AOSID(matchedAOSID)) & " : " & modifier
 
                 Me.lstModifiers.Items.Add(printstring)
@@ -651,7 +651,7 @@ Public Class frmPaperDoll
         End If
 
 
-        For index = 0 To 53
+        For index = 0 To NUM_OTHER_STATS - 1
             ' The modifier array has a fixed layout. Slots 0-68 are skills, whose AOSID equals the
             ' index. Slots 69-74 are attributes (AOSID 200-205), 75 is AOSID 100 and 76 is AOSID
             ' 101. Slots 77-130 are other stats, AOSID 400-453. For example, slot 77 gives stat
@@ -696,7 +696,7 @@ Public Class frmPaperDoll
         If Not IsNothing(fmMain.LoggingHandle) Then fmMain.LoggingHandle.DisableLogging()
 
         ' 30 matches the 2 dolls x 15 slots created in InitForm.
-        For otherIndex = 0 To 29
+        For otherIndex = 0 To NUM_EQUIP_SLOTS - 1
             Equipment(otherIndex).ClearItem()
             ttECForm.SetToolTip(Equipment(otherIndex).PB, "")
         Next
@@ -705,27 +705,27 @@ Public Class frmPaperDoll
         calculateTotalModifiers(combinedSkillMods, combinedAttributeMods, combinedHPNPMods, combinedOtherStats, -1)
 
         'set the attributes other field for each attribute
-        For modIndex = 0 To 5
-            attrCA(modIndex).Other = combinedAttributeMods(modIndex, 0)
+        For modIndex = 0 To NUM_ATTRS - 1
+            attrCA(modIndex).Other = combinedAttributeMods(modIndex, EQUIP_MODS)
         Next
         'recalculate Improved Points
         recalcIP()
 
         'set the skill other field for each skill
-        For modIndex = 0 To 68
-            skillsCA(modIndex).Other = combinedSkillMods(modIndex, 0)
+        For modIndex = 0 To NUM_SKILLS - 1
+            skillsCA(modIndex).Other = combinedSkillMods(modIndex, EQUIP_MODS)
         Next
 
         'now do additional stats like HP, NP, etc.
-        hpCA.Other = combinedHPNPMods(0, 0)
-        npCA.Other = combinedHPNPMods(1, 0)
+        hpCA.Other = combinedHPNPMods(0, EQUIP_MODS)
+        npCA.Other = combinedHPNPMods(1, EQUIP_MODS)
 
         'recalculate Improved Points
         recalcIP()
 
         ' Other stats use IDs 400-453, the same range as the modifier list. A result of -1 means
         ' the stat isn't displayed.
-        For statIndex = 0 To 53
+        For statIndex = 0 To NUM_OTHER_STATS - 1
             Dim findval As Integer
             findval = statDSP.findById((statIndex + 400))
             If Not findval = -1 Then

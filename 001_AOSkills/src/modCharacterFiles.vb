@@ -150,14 +150,14 @@ Module modCharacterFiles
         xwriter.WriteElementString("PROF", fmMain.ProfIndex)
         xwriter.WriteElementString("BREED", fmMain.BreedIndex)
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             xwriter.WriteStartElement("ATTR")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", attrNames(i))
             xwriter.WriteElementString("IP", attrCA(i).Improvement)
             xwriter.WriteEndElement()
         Next
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             xwriter.WriteStartElement("SKILL")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("NAME", skillNames(i))
@@ -188,7 +188,7 @@ Module modCharacterFiles
         xwriter.WriteEndElement()
 
         xwriter.WriteStartElement("EQUIPMENT")
-        For i = 0 To 29
+        For i = 0 To NUM_EQUIP_SLOTS - 1
             xwriter.WriteStartElement("SLOT")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("LO_AOID", fmPDoll.Equipment(i).LO_AOID)
@@ -199,7 +199,7 @@ Module modCharacterFiles
         xwriter.WriteEndElement()
 
         xwriter.WriteStartElement("IMPLANTS")
-        For i = 0 To 12
+        For i = 0 To MAX_IMPS
             xwriter.WriteStartElement("IMPLANT")
             xwriter.WriteAttributeString("ID", i)
             xwriter.WriteAttributeString("QL", impA(i).QL)

@@ -183,26 +183,26 @@ Module modEquipment
     Sub resetCombinedModArrays()
         Dim i As Integer
 
-        For i = 0 To 68
-            combinedSkillMods(i, 0) = 0
-            combinedSkillMods(i, 1) = 0
-            combinedSkillMods(i, 2) = 0
+        For i = 0 To NUM_SKILLS - 1
+            combinedSkillMods(i, EQUIP_MODS) = 0
+            combinedSkillMods(i, IMP_MODS) = 0
+            combinedSkillMods(i, PERK_MODS) = 0
         Next
 
-        For i = 0 To 5
-            combinedAttributeMods(i, 0) = 0
-            combinedAttributeMods(i, 1) = 0
-            combinedAttributeMods(i, 2) = 0
+        For i = 0 To NUM_ATTRS - 1
+            combinedAttributeMods(i, EQUIP_MODS) = 0
+            combinedAttributeMods(i, IMP_MODS) = 0
+            combinedAttributeMods(i, PERK_MODS) = 0
         Next
 
-        combinedHPNPMods(0, 0) = 0
-        combinedHPNPMods(0, 1) = 0
-        combinedHPNPMods(0, 2) = 0
-        combinedHPNPMods(1, 0) = 0
-        combinedHPNPMods(1, 1) = 0
-        combinedHPNPMods(1, 2) = 0
+        combinedHPNPMods(0, EQUIP_MODS) = 0
+        combinedHPNPMods(0, IMP_MODS) = 0
+        combinedHPNPMods(0, PERK_MODS) = 0
+        combinedHPNPMods(1, EQUIP_MODS) = 0
+        combinedHPNPMods(1, IMP_MODS) = 0
+        combinedHPNPMods(1, PERK_MODS) = 0
 
-        For i = 0 To 53
+        For i = 0 To NUM_OTHER_STATS - 1
             combinedOtherStats(i) = 0
         Next
     End Sub
@@ -216,12 +216,12 @@ Module modEquipment
         fmPDoll.Reset()
         fmImplant.Reset()
         noRecalc = True
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             skillsCA(i).Other = 0
             skillsCA(i).Implant = 0
         Next
 
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             attrCA(i).Other = 0
             attrCA(i).Implant = 0
         Next
@@ -411,20 +411,20 @@ Module modEquipment
     Sub appendToCombinedModArrays(ByRef tmpMods() As Integer, ByVal mod_type As Integer)
         Dim i As Integer
 
-        For i = 0 To 68
+        For i = 0 To NUM_SKILLS - 1
             combinedSkillMods(i, mod_type) += tmpMods(i)
         Next
 
-        For i = 0 To 5
-            combinedAttributeMods(i, mod_type) += tmpMods(i + 69)
+        For i = 0 To NUM_ATTRS - 1
+            combinedAttributeMods(i, mod_type) += tmpMods(i + NUM_SKILLS)
         Next
 
         combinedHPNPMods(0, mod_type) += tmpMods(75)
         combinedHPNPMods(1, mod_type) += tmpMods(76)
 
-        For i = 0 To 53
+        For i = 0 To NUM_OTHER_STATS - 1
             ' 69 + 6 + 2 = 77, the first other-stats index.
-            combinedOtherStats(i) += tmpMods(i + 69 + 6 + 2)
+            combinedOtherStats(i) += tmpMods(i + NUM_SKILLS + NUM_ATTRS + 2)
         Next
     End Sub
 
@@ -441,31 +441,31 @@ Module modEquipment
         Dim tmpMods(130) As Integer
 
         'first pass: iterate through equipment and total all non-implant data
-        For i = 0 To 29
+        For i = 0 To NUM_EQUIP_SLOTS - 1
             ' All 30 slots add into one tmpMods array before a single append to column 0.
             If Not i = slotToSkip Then getItemModifiers(fmPDoll.Equipment(i).LO_AOID, fmPDoll.Equipment(i).HI_AOID, fmPDoll.Equipment(i).QL, tmpMods)
         Next
-        appendToCombinedModArrays(tmpMods, 0)
+        appendToCombinedModArrays(tmpMods, EQUIP_MODS)
         ' A fresh zeroed array keeps equipment values from being counted again with the perks.
         tmpMods = New Integer(130) {}
 
         'second pass: iterate through clusters and add these mods to the total
-        For i = 0 To 12
+        For i = 0 To MAX_IMPS
             ' Implant entries 0-12 use the same 0-130 layout and go straight into column 1 without
             ' tmpMods.
-            For j = 0 To 68
-                combinedSkillMods(j, 1) += impA(i).TotalMods(j)
+            For j = 0 To NUM_SKILLS - 1
+                combinedSkillMods(j, IMP_MODS) += impA(i).TotalMods(j)
             Next
 
-            For j = 0 To 5
-                combinedAttributeMods(j, 1) += impA(i).TotalMods(j + 69)
+            For j = 0 To NUM_ATTRS - 1
+                combinedAttributeMods(j, IMP_MODS) += impA(i).TotalMods(j + NUM_SKILLS)
             Next
 
-            combinedHPNPMods(0, 1) += impA(i).TotalMods(75)
-            combinedHPNPMods(1, 1) += impA(i).TotalMods(76)
+            combinedHPNPMods(0, IMP_MODS) += impA(i).TotalMods(75)
+            combinedHPNPMods(1, IMP_MODS) += impA(i).TotalMods(76)
 
-            For j = 0 To 53
-                combinedOtherStats(j) += impA(i).TotalMods(j + 69 + 6 + 2)
+            For j = 0 To NUM_OTHER_STATS - 1
+                combinedOtherStats(j) += impA(i).TotalMods(j + NUM_SKILLS + NUM_ATTRS + 2)
             Next
         Next
         tmpMods = New Integer(130) {}
@@ -485,7 +485,7 @@ Module modEquipment
         Next
 
         ' All three perk lists share column 2.
-        appendToCombinedModArrays(tmpMods, 2)
+        appendToCombinedModArrays(tmpMods, PERK_MODS)
         tmpMods = New Integer(130) {}
 
         tmpMods = New Integer(130) {}
@@ -562,7 +562,7 @@ Module modEquipment
                                                       min_ql, _
                                                       max_cval, _
                                                       max_ql, _
-                                                      CInt(skillsCA(skillvalue).NakedValue) + combinedSkillMods(skillvalue, 0) + skillsCA(skillvalue).Implant)
+                                                      CInt(skillsCA(skillvalue).NakedValue) + combinedSkillMods(skillvalue, EQUIP_MODS) + skillsCA(skillvalue).Implant)
                             If int_limit < limit Then
                                 limit = int_limit
                             End If
@@ -573,7 +573,7 @@ Module modEquipment
                                                       min_ql, _
                                                       max_cval, _
                                                       max_ql, _
-                                                      CInt(attrCA(skillvalue - 200).NakedValue) + combinedAttributeMods(skillvalue - 200, 0) + attrCA(skillvalue - 200).Implant)
+                                                      CInt(attrCA(skillvalue - 200).NakedValue) + combinedAttributeMods(skillvalue - 200, EQUIP_MODS) + attrCA(skillvalue - 200).Implant)
                             If int_limit < limit Then
                                 limit = int_limit
                             End If
@@ -790,7 +790,7 @@ Module modEquipment
         Dim i As Integer
         Dim di As Integer
 
-        For i = 0 To 53
+        For i = 0 To NUM_OTHER_STATS - 1
             ' Stats absent from statDSP are skipped. Stat 417 gets no breed cap here, unlike in
             ' UpdateStats.
             di = statDSP.findById(i + 400)
@@ -858,26 +858,26 @@ Module modEquipment
         calculateTotalModifiers(combinedSkillMods, combinedAttributeMods, combinedHPNPMods, combinedOtherStats)
 
         'Process final attributes by attrFO results from earlier
-        For i = 0 To 5
+        For i = 0 To NUM_ATTRS - 1
             ' Only column 0, worn equipment, goes into the .Other fields.
-            attrCA(i).Other = combinedAttributeMods(i, 0)
+            attrCA(i).Other = combinedAttributeMods(i, EQUIP_MODS)
         Next
         modSkills.recalcIP()
 
         'Process final skills by skillFO results from earlier
-        For i = 0 To 68
-            skillsCA(i).Other = combinedSkillMods(i, 0)
+        For i = 0 To NUM_SKILLS - 1
+            skillsCA(i).Other = combinedSkillMods(i, EQUIP_MODS)
         Next
         modSkills.recalcIP()
 
         'Process final health and nano by results
         ' from earlier
-        hpCA.Other = combinedHPNPMods(0, 0)
-        npCA.Other = combinedHPNPMods(1, 0)
+        hpCA.Other = combinedHPNPMods(0, EQUIP_MODS)
+        npCA.Other = combinedHPNPMods(1, EQUIP_MODS)
 
         Dim aosID As Integer
 
-        For i = 0 To 53
+        For i = 0 To NUM_OTHER_STATS - 1
             'Given the index in the statDSP array, convert this index to its
             'associated AOID
             aosID = i + 400

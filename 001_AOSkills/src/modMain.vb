@@ -85,17 +85,17 @@ Module modMain
         fmMain.nudLevel.Value = 1
         ' Fixed counts: 69 skills, 6 attributes and 54 display stats, indices 0 to 68, 0 to 5 and
         ' 0 to 53.
-        For i As Integer = 0 To 68
+        For i As Integer = 0 To NUM_SKILLS - 1
             skillsCA(i).Improvement = 0
-            skillsCA(i).IPLeft = 1500
+            skillsCA(i).IPLeft = INIT_AVAIL_IP
         Next
 
-        For i As Integer = 0 To 5
+        For i As Integer = 0 To NUM_ATTRS - 1
             attrCA(i).Improvement = 0
-            attrCA(i).IPLeft = 1500
+            attrCA(i).IPLeft = INIT_AVAIL_IP
         Next
 
-        For i As Integer = 0 To 53
+        For i As Integer = 0 To NUM_OTHER_STATS - 1
             statDSP(i).StatValue = "0"
         Next
 
@@ -141,10 +141,10 @@ Module modMain
             outWriter.WriteElementString("WIDTH", fmPDoll.Width)
             outWriter.WriteElementString("HEIGHT", fmPDoll.Height)
         Else
-            outWriter.WriteElementString("TOP", form_positions(1, 0))
-            outWriter.WriteElementString("LEFT", form_positions(1, 1))
-            outWriter.WriteElementString("WIDTH", form_positions(1, 2))
-            outWriter.WriteElementString("HEIGHT", form_positions(1, 3))
+            outWriter.WriteElementString("TOP", form_positions(FORM_EQUP, FORM_TOP))
+            outWriter.WriteElementString("LEFT", form_positions(FORM_EQUP, FORM_LEFT))
+            outWriter.WriteElementString("WIDTH", form_positions(FORM_EQUP, FORM_WIDTH))
+            outWriter.WriteElementString("HEIGHT", form_positions(FORM_EQUP, FORM_HEIGHT))
         End If
         outWriter.WriteEndElement()
 
@@ -155,10 +155,10 @@ Module modMain
             outWriter.WriteElementString("WIDTH", fmImplant.Width)
             outWriter.WriteElementString("HEIGHT", fmImplant.Height)
         Else
-            outWriter.WriteElementString("TOP", form_positions(2, 0))
-            outWriter.WriteElementString("LEFT", form_positions(2, 1))
-            outWriter.WriteElementString("WIDTH", form_positions(2, 2))
-            outWriter.WriteElementString("HEIGHT", form_positions(2, 3))
+            outWriter.WriteElementString("TOP", form_positions(FORM_IMPLANT, FORM_TOP))
+            outWriter.WriteElementString("LEFT", form_positions(FORM_IMPLANT, FORM_LEFT))
+            outWriter.WriteElementString("WIDTH", form_positions(FORM_IMPLANT, FORM_WIDTH))
+            outWriter.WriteElementString("HEIGHT", form_positions(FORM_IMPLANT, FORM_HEIGHT))
         End If
         outWriter.WriteEndElement()
 
@@ -169,10 +169,10 @@ Module modMain
             outWriter.WriteElementString("WIDTH", fmBuff.Width)
             outWriter.WriteElementString("HEIGHT", fmBuff.Height)
         Else
-            outWriter.WriteElementString("TOP", form_positions(3, 0))
-            outWriter.WriteElementString("LEFT", form_positions(3, 1))
-            outWriter.WriteElementString("WIDTH", form_positions(3, 2))
-            outWriter.WriteElementString("HEIGHT", form_positions(3, 3))
+            outWriter.WriteElementString("TOP", form_positions(FORM_BUFF, FORM_TOP))
+            outWriter.WriteElementString("LEFT", form_positions(FORM_BUFF, FORM_LEFT))
+            outWriter.WriteElementString("WIDTH", form_positions(FORM_BUFF, FORM_WIDTH))
+            outWriter.WriteElementString("HEIGHT", form_positions(FORM_BUFF, FORM_HEIGHT))
         End If
         outWriter.WriteEndElement()
 
@@ -183,10 +183,10 @@ Module modMain
             outWriter.WriteElementString("WIDTH", fmBene.Width)
             outWriter.WriteElementString("HEIGHT", fmBene.Height)
         Else
-            outWriter.WriteElementString("TOP", form_positions(4, 0))
-            outWriter.WriteElementString("LEFT", form_positions(4, 1))
-            outWriter.WriteElementString("WIDTH", form_positions(4, 2))
-            outWriter.WriteElementString("HEIGHT", form_positions(4, 3))
+            outWriter.WriteElementString("TOP", form_positions(FORM_ORG, FORM_TOP))
+            outWriter.WriteElementString("LEFT", form_positions(FORM_ORG, FORM_LEFT))
+            outWriter.WriteElementString("WIDTH", form_positions(FORM_ORG, FORM_WIDTH))
+            outWriter.WriteElementString("HEIGHT", form_positions(FORM_ORG, FORM_HEIGHT))
         End If
         outWriter.WriteEndElement()
 
@@ -257,22 +257,22 @@ Module modMain
                         ' directly; the section bodies are whitespace or child elements.
                         Select Case strCurElement
                             Case "TOP"
-                                form_positions(whichWindow, 0) = CInt(inWindow.Value)
+                                form_positions(whichWindow, FORM_TOP) = CInt(inWindow.Value)
 
                             Case "LEFT"
-                                form_positions(whichWindow, 1) = CInt(inWindow.Value)
+                                form_positions(whichWindow, FORM_LEFT) = CInt(inWindow.Value)
 
                             Case "WIDTH"
-                                form_positions(whichWindow, 2) = CInt(inWindow.Value)
+                                form_positions(whichWindow, FORM_WIDTH) = CInt(inWindow.Value)
 
                             Case "HEIGHT"
-                                form_positions(whichWindow, 3) = CInt(inWindow.Value)
+                                form_positions(whichWindow, FORM_HEIGHT) = CInt(inWindow.Value)
 
                             Case "EQUIP"
-                                check_reqs(0) = CBool(inWindow.Value)
+                                check_reqs(CHECK_EQUIP) = CBool(inWindow.Value)
 
                             Case "IMPLANT"
-                                check_reqs(1) = CBool(inWindow.Value)
+                                check_reqs(CHECK_IMPLANT) = CBool(inWindow.Value)
                         End Select
 
                     Case XmlNodeType.CDATA

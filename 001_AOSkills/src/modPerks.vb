@@ -335,14 +335,14 @@ Module modPerks
         noRecalc = True
         ' Bounds must match the 69 skill and 6 attribute entries. Column 2 of the combined arrays
         ' is the value copied into each Perk field.
-        For i As Integer = 0 To 68
-            skillsCA(i).Perk = combinedSkillMods(i, 2)
+        For i As Integer = 0 To NUM_SKILLS - 1
+            skillsCA(i).Perk = combinedSkillMods(i, PERK_MODS)
         Next
-        For i As Integer = 0 To 5
-            attrCA(i).Perk = combinedAttributeMods(i, 2)
+        For i As Integer = 0 To NUM_ATTRS - 1
+            attrCA(i).Perk = combinedAttributeMods(i, PERK_MODS)
         Next
-        hpCA.Perk = combinedHPNPMods(0, 2)
-        npCA.Perk = combinedHPNPMods(1, 2)
+        hpCA.Perk = combinedHPNPMods(0, PERK_MODS)
+        npCA.Perk = combinedHPNPMods(1, PERK_MODS)
         Call modEquipment.PopulateOtherStats()
         noRecalc = oldNoRecalc
         Call recalcIP()
@@ -393,11 +393,11 @@ Module modPerks
         Dim oldNoRecalc As Boolean
         oldNoRecalc = noRecalc
         noRecalc = True
-        For j = 0 To 5
+        For j = 0 To NUM_ATTRS - 1
             attrCA(j).Perk = 0
         Next
 
-        For j = 0 To 68
+        For j = 0 To NUM_SKILLS - 1
             skillsCA(j).Perk = 0
         Next
         hpCA.Perk = 0

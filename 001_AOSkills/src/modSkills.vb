@@ -405,7 +405,7 @@ Module modSkills
     Public Function calcAbilityCap(ByVal abilities As Integer(), ByVal skillID As Integer) As Integer
         Dim tmpCap As Double = 0
 
-        For a As Integer = 0 To 5
+        For a As Integer = 0 To NUM_ATTRS - 1
             tmpCap += (abilities(a) * skillAbilities(skillID, a))
         Next
 
@@ -418,7 +418,7 @@ Module modSkills
     Public Function calcTrickleDown(ByVal abilities As Integer(), ByVal skillID As Integer) As Integer
         Dim tmpCap As Double = 0
 
-        For a As Integer = 0 To 5
+        For a As Integer = 0 To NUM_ATTRS - 1
             tmpCap += (abilities(a) * skillAbilities(skillID, a))
         Next
 
@@ -579,13 +579,13 @@ Module modSkills
                             If j < 100 Then
                                 ' The value compared is the naked value plus both columns of
                                 ' combined modifiers, and it must exceed val; equal fails.
-                                If CInt(skillsCA(j).NakedValue) + combinedSkillMods(j, 0) + combinedSkillMods(j, 1) > val Then
+                                If CInt(skillsCA(j).NakedValue) + combinedSkillMods(j, EQUIP_MODS) + combinedSkillMods(j, IMP_MODS) > val Then
                                 Else
                                     res = False
                                     Exit For
                                 End If
                             ElseIf j >= 200 And j <= 205 Then
-                                If CInt(attrCA(j - 200).NakedValue) + combinedAttributeMods(j - 200, 0) + combinedAttributeMods(j - 200, 1) > val Then
+                                If CInt(attrCA(j - 200).NakedValue) + combinedAttributeMods(j - 200, EQUIP_MODS) + combinedAttributeMods(j - 200, IMP_MODS) > val Then
                                 Else
                                     res = False
                                     Exit For
@@ -641,12 +641,12 @@ Module modSkills
 
         Dim pIP As Integer = calcIP(modMain.fmMain.NudLevelValue)
         Dim z As Integer
-        For z = 0 To 5
+        For z = 0 To NUM_ATTRS - 1
             ' The full pool is shown even when no profession or breed is selected, since the exit
             ' below skips the cost pass.
             attrCA(z).IPLeft = pIP
         Next
-        For z = 0 To 68
+        For z = 0 To NUM_SKILLS - 1
             skillsCA(z).IPLeft = pIP
         Next
 
@@ -657,7 +657,7 @@ Module modSkills
         Dim tempVal4 As Integer
         Dim pk As Integer
 
-        For z = 0 To 5
+        For z = 0 To NUM_ATTRS - 1
             attrCA(z).UseHandler = False
             tempVal3 = attrCA(z).Improvement
             pk = attrCap(modMain.fmMain.NudLevelValue, cb, z)
@@ -676,7 +676,7 @@ Module modSkills
             attrCA(z).UseHandler = True
             attrCA(z).changed()
         Next
-        For z = 0 To 68
+        For z = 0 To NUM_SKILLS - 1
             skillsCA(z).UseHandler = False
             tempVal3 = skillsCA(z).Improvement
             pk = calcLevelCap(modMain.fmMain.NudLevelValue, cp, z)
@@ -696,12 +696,12 @@ Module modSkills
         Next
         modMain.fmMain.LblIPText = CStr(pIP)
 
-        For z = 0 To 5
+        For z = 0 To NUM_ATTRS - 1
             ' Each control now gets the balance left after all costs, replacing the full pool set
             ' earlier.
             attrCA(z).IPLeft = pIP
         Next
-        For z = 0 To 68
+        For z = 0 To NUM_SKILLS - 1
             skillsCA(z).IPLeft = pIP
         Next
 
