@@ -521,10 +521,10 @@ Public Class aosImplantItem
             ' + 2 skips 69 skills, 6 abilities and the two pools, so idx 0 reads mods(77) and idx
             ' 53 reads mods(130), the last element.
             For idx As Integer = 0 To NUM_OTHER_STATS - 1
-                Dim lulz As Integer = statDSP.findById(idx + 400)
+                Dim dspIdx As Integer = statDSP.findById(idx + 400)
 
-                If Not lulz = -1 Then
-                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) + mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
+                If Not dspIdx = -1 Then
+                    statDSP(dspIdx).StatValue = CInt(statDSP(dspIdx).StatValue) + mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
                 End If
             Next
 
@@ -563,10 +563,10 @@ Public Class aosImplantItem
             ' This mirrors the lock loop. Both loops must use the same index mapping, or the
             ' values drift on every lock cycle.
             For idx As Integer = 0 To NUM_OTHER_STATS - 1
-                Dim lulz As Integer = statDSP.findById(idx + 400)
+                Dim dspIdx As Integer = statDSP.findById(idx + 400)
 
-                If Not lulz = -1 Then
-                    statDSP(lulz).StatValue = CInt(statDSP(lulz).StatValue) - mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
+                If Not dspIdx = -1 Then
+                    statDSP(dspIdx).StatValue = CInt(statDSP(dspIdx).StatValue) - mods(idx + NUM_SKILLS + NUM_ATTRS + 2)
                 End If
             Next
 
@@ -763,8 +763,8 @@ Public Class aosImplantItem
     ''' placeholder is read from cmbShiny.Items(0).
     ''' </summary>
     Public Sub setElement(ByVal sbf As String, ByVal n As String)
-        Dim uh As Boolean
-        uh = prvUseHandler
+        Dim oldUseHandler As Boolean
+        oldUseHandler = prvUseHandler
         prvUseHandler = False
 
         If (sbf = "Shiny") Then
@@ -871,7 +871,7 @@ Public Class aosImplantItem
             End If
         End If
 
-        prvUseHandler = uh
+        prvUseHandler = oldUseHandler
 
         If prvUseHandler = True Then
             prvHandler.Invoke(Me, Nothing)
@@ -892,9 +892,9 @@ Public Class aosImplantItem
     End Function
 
     Public Sub Reset()
-        Dim uh As Boolean
+        Dim oldUseHandler As Boolean
 
-        uh = prvUseHandler
+        oldUseHandler = prvUseHandler
         prvUseHandler = False
 
         ' The order matters here: S may turn into A or C, which the next two checks then move back
@@ -924,7 +924,7 @@ Public Class aosImplantItem
         BreedID = 0
         updateTT()
 
-        prvUseHandler = uh
+        prvUseHandler = oldUseHandler
         ' The handler is not called while initApp is set.
         If (prvUseHandler = True) And (initApp = False) Then
             prvHandler.Invoke(Me, Nothing)

@@ -8,23 +8,23 @@ Public Class aosSkillAttrItemArray
 
     ' Define a method to add structures to the collection
     Public Function AddNewNUD(ByVal tp As TabPage, ByRef nm As String, ByVal id As Integer) As aosSkillAttrItem
-        Dim leCloser As New aosSkillAttrItem
+        Dim newItem As New aosSkillAttrItem
 
-        List.Add(leCloser)
-        tp.Controls.Add(leCloser)
-        leCloser.ControlTabPage = tp
-        leCloser.Top = 4
-        leCloser.Left = 4
-        leCloser.Width = 648
-        leCloser.Height = 30
+        List.Add(newItem)
+        tp.Controls.Add(newItem)
+        newItem.ControlTabPage = tp
+        newItem.Top = 4
+        newItem.Left = 4
+        newItem.Width = 648
+        newItem.Height = 30
         ' This is set after List.Add, so Tag equals the item's index in the list. Remove only
         ' takes the last item, so the remaining tags stay correct.
-        leCloser.Tag = Me.Count - 1
+        newItem.Tag = Me.Count - 1
 
-        leCloser.ItemName = nm
-        leCloser.ItemID = id
+        newItem.ItemName = nm
+        newItem.ItemID = id
 
-        Return leCloser
+        Return newItem
     End Function
 
     ' Define a method to delete structures from the collection

@@ -76,10 +76,10 @@ Class clsBuffArray
     ' Define a method to add structures to the collection
     Public Function AddNew(ByVal aoid As Int32, ByRef name As String, ByVal prof As Integer, ByVal target As Integer, ByVal fpable As Integer) As clsBuff
         ' The value passed as target becomes the buff's self flag.
-        Dim leCloser As New clsBuff(aoid, name, prof, target, fpable)
+        Dim newBuff As New clsBuff(aoid, name, prof, target, fpable)
 
-        List.Add(leCloser)
-        Return leCloser
+        List.Add(newBuff)
+        Return newBuff
     End Function
 
     ' Define a method to delete structures from the collection

@@ -406,11 +406,11 @@ Public Class frmBenefits
 
     End Sub
     Sub getOrgBenefitModifiers(ByVal lo_aoid As Integer, ByVal hi_aoid As Integer, ByVal ql As Integer, ByRef tmpMods() As Integer)
-        Dim lowdap As String = modSQLite.getStrModifiersByType(lo_aoid, EffectTypes.Deltas, True)
-        Dim hidap As String = modSQLite.getStrModifiersByType(hi_aoid, EffectTypes.Deltas, True)
+        Dim lo_mods As String = modSQLite.getStrModifiersByType(lo_aoid, EffectTypes.Deltas, True)
+        Dim hi_mods As String = modSQLite.getStrModifiersByType(hi_aoid, EffectTypes.Deltas, True)
         ' Values for the requested QL are interpolated between the lowest and highest variants and
         ' added into tmpMods.
-        ParseInterpolateAndAppend(lo_aoid, hi_aoid, lowdap, hidap, ql, tmpMods)
+        ParseInterpolateAndAppend(lo_aoid, hi_aoid, lo_mods, hi_mods, ql, tmpMods)
     End Sub
     ''' <summary>
     ''' An adjust of 1 adds the modifiers. Slots that are zero are skipped.

@@ -382,7 +382,7 @@ Partial Public Class frmMain
 
     Private Sub frmMain_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         ' Cleared on any visibility change, including the first show.
-        initAppNain = False
+        initAppMain = False
     End Sub
 
 End Class

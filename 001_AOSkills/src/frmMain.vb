@@ -432,7 +432,7 @@ Partial Public Class frmMain
             Next
         End If
 
-        If initAppNain = False Then
+        If initAppMain = False Then
             fmBuff.Reset()
 
             fmPDoll.Reset()

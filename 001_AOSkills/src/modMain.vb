@@ -28,7 +28,7 @@ Module modMain
     Public numResearchCheckboxes As Integer = 0
     Public noRecalc As Boolean = False
     Public initApp As Boolean = True
-    Public initAppNain As Boolean = True
+    Public initAppMain As Boolean = True
     Public home_dir As String
 
     Public loadingData As Boolean = False

@@ -130,9 +130,9 @@ Module modPerks
         ''' </summary>
         Public Function AddNewPerk(p_aoid As Integer, p_name As String, p_num As Integer) As Perk
             ' instantiate the perk and add it to the list
-            Dim contact As New Perk(p_aoid, p_name, If(p_num > 10, p_num - 10, p_num))
-            MyBase.List.Add(contact)
-            Return contact
+            Dim newPerk As New Perk(p_aoid, p_name, If(p_num > 10, p_num - 10, p_num))
+            MyBase.List.Add(newPerk)
+            Return newPerk
         End Function
 
         ''' <summary>

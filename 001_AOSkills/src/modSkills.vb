@@ -520,23 +520,22 @@ Module modSkills
     Public Function compareReqToChar(ByVal req_array As Integer(,)) As Boolean
         Dim op As Integer
         Dim val As Integer
-        Dim lqvy As Integer
-        Dim prof As Integer
-        Dim charProg As Integer
+        Dim qualifier As Integer
+        Dim titleLevel As Integer
         Dim charProf As Integer
         Dim res As Boolean = True
         Dim profcmp As String = ""
         For col As Integer = req_array.GetLowerBound(1) To req_array.GetUpperBound(1)
             op = req_array(0, col)
             val = req_array(1, col)
-            lqvy = req_array(2, col)
+            qualifier = req_array(2, col)
             Select Case op
                 Case 33
                     ' I don't really understand this, but every item I've looked at does it this way. Seems to always be "LTE" (33, less than or equal to).
                 Case 37 ' to a certain number in title levels (control visible when level surpasses this)
-                    charProg = calcTitleLevel(CInt(modMain.fmMain.nudLevel.Value))
+                    titleLevel = calcTitleLevel(CInt(modMain.fmMain.nudLevel.Value))
                     ' The title level must be strictly greater than val.
-                    If charProg > val Then
+                    If titleLevel > val Then
                     Else
                         res = False
                         Exit For
@@ -594,7 +593,7 @@ Module modSkills
 
 
                         End If
-                    ElseIf op = 0 And lqvy = 93 And val >= 1250 And val <= 1252 Then
+                    ElseIf op = 0 And qualifier = 93 And val >= 1250 And val <= 1252 Then
                         ' Only op 0 with qualifier 93 and a value of 1250 to 1252 reaches here;
                         ' other op 0 entries are ignored.
                         Dim altechlv As Integer = 0
