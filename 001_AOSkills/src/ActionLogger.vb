@@ -87,7 +87,7 @@ Public Class ActionLogger
     Private Function IsSelStr(ByRef strItem As String) As String
         ' Only this exact padded placeholder is logged as "Empty". Any other spacing is written as
         ' it stands.
-        If strItem = "                   ...                   " Then
+        If strItem = SEL_STRING Then
             Return "Empty"
         Else
             Return strItem

@@ -164,7 +164,7 @@ Public Class aosImplantItem
             End If
             ' This is the placeholder for "nothing selected". It is item 0 of every list and must
             ' match the literal used elsewhere exactly, and lookups swap it for "Empty".
-            Return "                   ...                   "
+            Return SEL_STRING
         End Get
     End Property
 
@@ -173,7 +173,7 @@ Public Class aosImplantItem
             If Not cmbBright.SelectedIndex = -1 Then
                 Return cmbBright.Items(cmbBright.SelectedIndex).ToString()
             End If
-            Return "                   ...                   "
+            Return SEL_STRING
         End Get
     End Property
 
@@ -182,7 +182,7 @@ Public Class aosImplantItem
             If Not cmbFaded.SelectedIndex = -1 Then
                 Return cmbFaded.Items(cmbFaded.SelectedIndex).ToString()
             End If
-            Return "                   ...                   "
+            Return SEL_STRING
         End Get
     End Property
 
@@ -191,7 +191,7 @@ Public Class aosImplantItem
             If Not cmbSymbSpirit.SelectedIndex = -1 Then
                 Return cmbSymbSpirit.Items(cmbSymbSpirit.SelectedIndex).ToString()
             End If
-            Return "                   ...                   "
+            Return SEL_STRING
         End Get
     End Property
 
@@ -368,15 +368,15 @@ Public Class aosImplantItem
             Dim shiny_cluster_name As String = ShinyCluster
             Dim slot_flags As Integer
 
-            If faded_cluster_name = "                   ...                   " Then
+            If faded_cluster_name = SEL_STRING Then
                 faded_cluster_name = "Empty"
             End If
 
-            If bright_cluster_name = "                   ...                   " Then
+            If bright_cluster_name = SEL_STRING Then
                 bright_cluster_name = "Empty"
             End If
 
-            If shiny_cluster_name = "                   ...                   " Then
+            If shiny_cluster_name = SEL_STRING Then
                 shiny_cluster_name = "Empty"
             End If
 
@@ -395,7 +395,7 @@ Public Class aosImplantItem
             End If
         ElseIf SorI = "S" Then
             Dim implant_name As String = SymbiantOrSpirit
-            If implant_name = "                   ...                   " Then
+            If implant_name = SEL_STRING Then
                 lo_aoid = -1
                 hi_aoid = -1
             Else
@@ -517,9 +517,9 @@ Public Class aosImplantItem
             noRecalc = False
             recalcIP()
 
-            ' Slots 77 to 130 of mods feed the stats with ids 400 to 453. The offset idx + 69 + 6
-            ' + 2 skips 69 skills, 6 abilities and the two pools, so idx 0 reads mods(77) and idx
-            ' 53 reads mods(130), the last element.
+            ' Slots 77 to 130 of mods feed the stats with ids 400 to 453. The offset idx + NUM_SKILLS
+            ' + NUM_ATTRS + 2 skips 69 skills, 6 abilities and the two pools, so idx 0 reads mods(77)
+            ' and idx 53 reads mods(130), the last element.
             For idx As Integer = 0 To NUM_OTHER_STATS - 1
                 Dim dspIdx As Integer = statDSP.findById(idx + 400)
 
@@ -588,11 +588,11 @@ Public Class aosImplantItem
         cmbShiny.Items.Clear()
         ' The placeholder goes first so that index 0 always means none. "Empty" rows are skipped
         ' because the placeholder stands for them.
-        cmbShiny.Items.Add("                   ...                   ")
+        cmbShiny.Items.Add(SEL_STRING)
         cmbBright.Items.Clear()
-        cmbBright.Items.Add("                   ...                   ")
+        cmbBright.Items.Add(SEL_STRING)
         cmbFaded.Items.Clear()
-        cmbFaded.Items.Add("                   ...                   ")
+        cmbFaded.Items.Add(SEL_STRING)
         While reader.Read()
 
             Dim sc As String
@@ -692,7 +692,7 @@ Public Class aosImplantItem
         Dim I_name As String
 
         cmbSymbSpirit.Items.Clear()
-        cmbSymbSpirit.Items.Add("                   ...                   ")
+        cmbSymbSpirit.Items.Add(SEL_STRING)
 
         Dim init As New aosInitProgress
         init.AOSInitMax = symbs.Length - 1
@@ -1079,7 +1079,7 @@ Public Class aosImplantItem
             ql_text = ql_text.Substring(0, ql_text.Length - 1)
             QL = ql_text
 
-            If Not SymbiantOrSpirit = "                   ...                   " Then
+            If Not SymbiantOrSpirit = SEL_STRING Then
 
                 Dim symb_spirit_bonuses As String
                 symb_spirit_bonuses = SymbSpiritBonuses
@@ -1178,13 +1178,13 @@ Public Class aosImplantItem
     Private Sub updateTT()
 
         Dim tips As String = ""
-        If ShinyCluster <> "                   ...                   " Then
+        If ShinyCluster <> SEL_STRING Then
 
             tips &= ShinyCluster & " : " & CStr(ShinyClusterBonus)
         End If
 
 
-        If BrightCluster <> "                   ...                   " Then
+        If BrightCluster <> SEL_STRING Then
 
             If tips <> "" Then
                 tips &= vbLf
@@ -1193,7 +1193,7 @@ Public Class aosImplantItem
         End If
 
 
-        If FadedCluster <> "                   ...                   " Then
+        If FadedCluster <> SEL_STRING Then
 
             If tips <> "" Then
                 tips &= vbLf
@@ -1271,15 +1271,15 @@ Public Class aosImplantItem
 
         If lblType.Text = "I" Then
 
-            If sb = "                   ...                   " Then
+            If sb = SEL_STRING Then
                 sb = "Empty"
             End If
 
-            If br = "                   ...                   " Then
+            If br = SEL_STRING Then
                 br = "Empty"
             End If
 
-            If sh = "                   ...                   " Then
+            If sh = SEL_STRING Then
                 sh = "Empty"
             End If
 
@@ -1297,7 +1297,7 @@ Public Class aosImplantItem
 
         ElseIf lblType.Text = "S" Then
 
-            If ss = "                   ...                   " Then
+            If ss = SEL_STRING Then
                 impAOID(0) = -1
                 impAOID(1) = -1
             Else
@@ -1333,9 +1333,9 @@ Public Class aosImplantItem
 
         attrib_name = ""
         ' These are ByRef, so the placeholder becomes "Empty" in the caller's variables too.
-        fadedClusterName = IIf(fadedClusterName = "                   ...                   ", "Empty", fadedClusterName).ToString()
-        brightClusterName = IIf(brightClusterName = "                   ...                   ", "Empty", brightClusterName).ToString()
-        shinyClusterName = IIf(shinyClusterName = "                   ...                   ", "Empty", shinyClusterName).ToString()
+        fadedClusterName = IIf(fadedClusterName = SEL_STRING, "Empty", fadedClusterName).ToString()
+        brightClusterName = IIf(brightClusterName = SEL_STRING, "Empty", brightClusterName).ToString()
+        shinyClusterName = IIf(shinyClusterName = SEL_STRING, "Empty", shinyClusterName).ToString()
         attrib_name_t = findByClusters(shinyClusterName, brightClusterName, fadedClusterName)
 
         If attrib_name_t = "NOMATCH" Then

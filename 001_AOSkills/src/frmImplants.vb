@@ -28,7 +28,7 @@ Public Class frmImplants
     Private Sub updateSkills(ByRef cluster_name As String, ByVal cluster_bonus As Integer)
 
         ' The padded ellipsis entry is skipped; any other name is looked up.
-        If cluster_name <> "                   ...                   " Then
+        If cluster_name <> SEL_STRING Then
             Dim internalID As Integer = objSkillDict.Find_AOInternalID_From_AOInternalName(cluster_name)
             Dim skillID As Integer = objSkillDict.Find_AOSID_From_AOInternalID(internalID)
             ' ID ranges: below 100 is a skill, 200 to 205 map to attributes 0 to 5, 100 is health

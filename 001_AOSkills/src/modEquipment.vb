@@ -158,7 +158,7 @@ Module modEquipment
         oSkillDict.AddSkill(454, "Scale", 360, "Scale", "Scale")
 
         'Empty skill for blank UI options
-        oSkillDict.AddSkill(-1, "                   ...                   ", -1, "Empty", "Empty")
+        oSkillDict.AddSkill(-1, SEL_STRING, -1, "Empty", "Empty")
     End Sub
 
     ''' <summary>
@@ -423,7 +423,7 @@ Module modEquipment
         combinedHPNPMods(1, mod_type) += tmpMods(76)
 
         For i = 0 To NUM_OTHER_STATS - 1
-            ' 69 + 6 + 2 = 77, the first other-stats index.
+            ' NUM_SKILLS + NUM_ATTRS + 2 = 77, the first other-stats index.
             combinedOtherStats(i) += tmpMods(i + NUM_SKILLS + NUM_ATTRS + 2)
         Next
     End Sub
@@ -604,9 +604,9 @@ Module modEquipment
         Dim actualBonus As Integer
 
         'Check for empty Cluster slots first
-        fadedName = IIf(fadedName = "                   ...                   ", "Empty", fadedName).ToString
-        brightName = IIf(brightName = "                   ...                   ", "Empty", brightName).ToString
-        shinyName = IIf(shinyName = "                   ...                   ", "Empty", shinyName).ToString
+        fadedName = IIf(fadedName = SEL_STRING, "Empty", fadedName).ToString
+        brightName = IIf(brightName = SEL_STRING, "Empty", brightName).ToString
+        shinyName = IIf(shinyName = SEL_STRING, "Empty", shinyName).ToString
         ' The result is "NOMATCH" or four fields separated by #.
         Dim val As String = modSQLite.findByClusters(shinyName, brightName, fadedName)
 
@@ -678,7 +678,7 @@ Module modEquipment
 
         'First we need to extract the symbiant name from the names from the frmImplant.  These are
         'usually defined as "Symbiant_Name (QL...)".
-        If symbiantName = "                   ...                   " Then Return ""
+        If symbiantName = SEL_STRING Then Return ""
 
         qlPos = symbiantName.IndexOf("(QL", StringComparison.Ordinal)
         ' The name must contain "(QL" preceded by a space, which qlPos - 1 drops. Without "(QL",
@@ -708,9 +708,9 @@ Module modEquipment
         Dim loQLReq(,) As Integer
 
         'Check for empty Cluster slots first
-        fadedClusterName = IIf(fadedClusterName = "                   ...                   ", "Empty", fadedClusterName).ToString
-        brightClusterName = IIf(brightClusterName = "                   ...                   ", "Empty", brightClusterName).ToString
-        shinyClusterName = IIf(shinyClusterName = "                   ...                   ", "Empty", shinyClusterName).ToString
+        fadedClusterName = IIf(fadedClusterName = SEL_STRING, "Empty", fadedClusterName).ToString
+        brightClusterName = IIf(brightClusterName = SEL_STRING, "Empty", brightClusterName).ToString
+        shinyClusterName = IIf(shinyClusterName = SEL_STRING, "Empty", shinyClusterName).ToString
         Dim val As String = modSQLite.findByClusters(shinyClusterName, brightClusterName, fadedClusterName)
 
         If val = "NOMATCH" Then Return -1
