@@ -1019,14 +1019,14 @@ Module modSQLite
     ''' </summary>
     Function getBuffList(ByRef num_recs As Integer) As SQLiteDataReader
         Dim db_reader As SQLiteDataReader
-        Dim db_command1 As SQLiteCommand
-        Dim db_command2 As SQLiteCommand
-        Dim db_reader1 As SQLiteDataReader
+        Dim count_command As SQLiteCommand
+        Dim list_command As SQLiteCommand
+        Dim count_reader As SQLiteDataReader
 
         Dim sSQL As String
 
         Try
-            db_command1 = db_conn.CreateCommand
+            count_command = db_conn.CreateCommand
             sSQL = "SELECT COUNT(DISTINCT tblAO.aoid) AS count " &
                    "FROM tblAO " &
                    "LEFT OUTER JOIN tblItemReqs ON tblItemReqs.aoid = tblAO.aoid AND tblItemReqs.attribute IN (60, 368, 455) AND tblItemReqs.value NOT IN (95, 97) " &
@@ -1043,15 +1043,15 @@ Module modSQLite
                    "AND NOT EXISTS (SELECT 1 FROM tblItemReqs WHERE tblItemReqs.attribute = 455 AND tblItemReqs.aoid = tblAO.aoid)"
 
             ' count number of records...
-            db_command1.CommandText = sSQL
-            db_reader1 = db_command1.ExecuteReader
-            db_reader1.Read()
-            num_recs = db_reader1.GetInt32(0)
-            db_reader1.Close()
-            db_command1.Dispose()
+            count_command.CommandText = sSQL
+            count_reader = count_command.ExecuteReader
+            count_reader.Read()
+            num_recs = count_reader.GetInt32(0)
+            count_reader.Close()
+            count_command.Dispose()
 
             ' ...and retrieve list
-            db_command2 = db_conn.CreateCommand
+            list_command = db_conn.CreateCommand
 
             ' The requirement filter sits in the ON clause, so buffs without a profession
             ' requirement still appear, with prof -1. Target 1 or 2 maps to 1 and anything else to
@@ -1074,9 +1074,9 @@ Module modSQLite
                      "AND tblItemEffects.value1 = tblAO.aoid) " &
                    "AND NOT EXISTS (SELECT 1 FROM tblItemReqs WHERE tblItemReqs.attribute = 455 AND tblItemReqs.aoid = tblAO.aoid)"
 
-            db_command2.CommandText = sSQL
+            list_command.CommandText = sSQL
 
-            db_reader = db_command2.ExecuteReader
+            db_reader = list_command.ExecuteReader
             getBuffList = db_reader
 
         Catch ex As Exception

@@ -651,23 +651,23 @@ Module modSkills
 
         If cp = -1 Or cb = -1 Then Exit Sub
 
-        Dim tempVal2 As Integer
-        Dim tempVal3 As Integer
-        Dim tempVal4 As Integer
-        Dim pk As Integer
+        Dim newImprove As Integer
+        Dim curImprove As Integer
+        Dim cost As Integer
+        Dim cap As Integer
 
         For z = 0 To NUM_ATTRS - 1
             attrCA(z).UseHandler = False
-            tempVal3 = attrCA(z).Improvement
-            pk = attrCap(modMain.fmMain.NudLevelValue, cb, z)
+            curImprove = attrCA(z).Improvement
+            cap = attrCap(modMain.fmMain.NudLevelValue, cb, z)
             ' An improvement above a cap that a level or breed change has lowered is cut back to
             ' the cap, and a negative one is set to zero, before its cost is charged.
-            tempVal2 = (IIf(tempVal3 > pk, pk, tempVal3))
-            tempVal2 = CInt(IIf(tempVal2 < 0, 0, tempVal2))
-            attrCA(z).MaxImprove = pk
-            attrCA(z).Improvement = CInt(tempVal2)
-            tempVal4 = calcTotalAttrCost(tempVal2, cb, z)
-            pIP -= tempVal4
+            newImprove = (IIf(curImprove > cap, cap, curImprove))
+            newImprove = CInt(IIf(newImprove < 0, 0, newImprove))
+            attrCA(z).MaxImprove = cap
+            attrCA(z).Improvement = newImprove
+            cost = calcTotalAttrCost(newImprove, cb, z)
+            pIP -= cost
             attrA(z) = attrCA(z).Value
             ' Unbuffed values feed the skill caps and buffed values feed trickle-down. Buffs
             ' therefore add trickle-down but never raise how far a skill may be improved.
@@ -677,18 +677,18 @@ Module modSkills
         Next
         For z = 0 To NUM_SKILLS - 1
             skillsCA(z).UseHandler = False
-            tempVal3 = skillsCA(z).Improvement
-            pk = calcLevelCap(modMain.fmMain.NudLevelValue, cp, z)
+            curImprove = skillsCA(z).Improvement
+            cap = calcLevelCap(modMain.fmMain.NudLevelValue, cp, z)
             ' The cap is the lower of the level cap and the attribute cap.
-            pk = (IIf(pk > calcAbilityCap(unbuffedAttrA, z), calcAbilityCap(unbuffedAttrA, z), pk))
-            tempVal2 = (IIf(tempVal3 > pk, pk, tempVal3))
-            tempVal2 = CInt(IIf(tempVal2 < 0, 0, tempVal2))
-            skillsCA(z).MaxImprove = pk
-            skillsCA(z).Improvement = CInt(tempVal2)
-            tempVal4 = calcTotalSkillCost(tempVal2, cp, z)
+            cap = (IIf(cap > calcAbilityCap(unbuffedAttrA, z), calcAbilityCap(unbuffedAttrA, z), cap))
+            newImprove = (IIf(curImprove > cap, cap, curImprove))
+            newImprove = CInt(IIf(newImprove < 0, 0, newImprove))
+            skillsCA(z).MaxImprove = cap
+            skillsCA(z).Improvement = newImprove
+            cost = calcTotalSkillCost(newImprove, cp, z)
             ' Nothing keeps pIP from going below zero, so overspent points show as a negative
             ' balance.
-            pIP -= tempVal4
+            pIP -= cost
             skillsCA(z).TrickleDown = calcTrickleDown(attrA, z)
             skillsCA(z).UseHandler = True
             skillsCA(z).changed()
