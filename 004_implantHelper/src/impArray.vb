@@ -18,8 +18,8 @@ Public Class impArray
         ' with id 2 sits at 32 + 2 * (30 + 8) = 108.
         Dim ht As Double = CInt(HTDF * (dpix / DPI96))
         Const OFST = 8
-        Const TOPSTart = 32
-        itm.Top = TOPSTart + (id * (ht + OFST))
+        Const TOPSTART = 32
+        itm.Top = TOPSTART + (id * (ht + OFST))
         itm.Left = 88
         itm.Width = 680
         itm.Height = ht
