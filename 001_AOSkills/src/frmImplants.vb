@@ -211,6 +211,8 @@ Public Class frmImplants
 
         For i = 0 To MAX_IMPS
             Call impA(i).Reset()
+            impA(i).ProfessionID = fmMain.cmbProf.SelectedIndex
+            impA(i).BreedID = fmMain.cmbBreed.SelectedIndex
         Next i
 
     End Sub

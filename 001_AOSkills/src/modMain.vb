@@ -194,8 +194,16 @@ Module modMain
 
         outWriter.WriteStartElement("CHECKREQS")
         ' Booleans are written as True or False, which CBool reads back in LoadWindowsData.
-        outWriter.WriteElementString("EQUIP", fmPDoll.chkReqs.Checked)
-        outWriter.WriteElementString("IMPLANT", fmImplant.chkReqs.Checked)
+        If fmPDollShown = True Then
+            outWriter.WriteElementString("EQUIP", fmPDoll.chkReqs.Checked)
+        Else
+            outWriter.WriteElementString("EQUIP", check_reqs(CHECK_EQUIP))
+        End If
+        If fmImplantShown = True Then
+            outWriter.WriteElementString("IMPLANT", fmImplant.chkReqs.Checked)
+        Else
+            outWriter.WriteElementString("IMPLANT", check_reqs(CHECK_IMPLANT))
+        End If
         outWriter.WriteEndElement()
 
         outWriter.WriteEndElement()

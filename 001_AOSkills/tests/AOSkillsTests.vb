@@ -112,6 +112,18 @@ Public Class AOSkillsTests
     End Sub
 
     <Fact>
+    Public Sub SaveAndOpen_KeepsAProfessionsSymbiantWhenThatProfessionIsAlreadySelected()
+        Dim soldier = "Eye Symbiant, Artillery Unit Alpha (QL150)"
+        Dim f = Write("soldier.xml", "<CHAR><LEVEL>60</LEVEL><ALIENTITLE>0</ALIENTITLE><PROF>12</PROF><BREED>0</BREED>" &
+            "<IMPLANTS><IMPLANT ID=""0"" QL=""150"" TYPE=""S"" SYMB=""" & soldier & """ /></IMPLANTS></CHAR>")
+        Run(Sub()
+                fmMain.ProfIndex = 12
+                loadDataNew(f)
+                Assert.Equal(soldier, impA(0).SymbiantOrSpirit)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Open_ReadsTheCharacterFileCharacterParserWrites()
         Dim f = Write("character_x.xml", "<?xml version=""1.0"" encoding=""utf-8"" standalone=""yes""?><CHAR><LEVEL>100</LEVEL><ALIENTITLE>2</ALIENTITLE><PROF>0</PROF><BREED>0</BREED>" &
             "<ATTR ID=""0"" NAME=""Strength""><IP>40</IP></ATTR><SKILL ID=""22"" NAME=""Pistol""><IP>5</IP></SKILL>" &
@@ -279,6 +291,21 @@ Public Class AOSkillsTests
                 Assert.False(compareReqToChar(New Integer(,) {{112}, {pistol}, {0}}))
             End Sub)
     End Sub
+    <Fact>
+    Public Sub Preferences_KeepTheCheckReqsOfConfiguratorsNotShownThisSession()
+        File.WriteAllText("aoskills_prefs.xml", File.ReadAllText("aoskills_prefs.xml").Replace("True", "False"))
+        Run(Sub()
+                LoadWindowsData()
+                fmPDollShown = False
+                fmImplantShown = False
+                SaveWindowData()
+                check_reqs = {True, True}
+                LoadWindowsData()
+                Assert.Equal({False, False}, check_reqs)
+                check_reqs = {True, True}
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub Logging_WritesToTheLogsFolderBesideTheProgram()
         Dim logs = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "logs")
